@@ -146,7 +146,7 @@ Public Class frmMenu
     End Sub
 
     Private Sub btn来局カレンダー_Click(sender As System.Object, e As System.EventArgs) Handles btn来局カレンダー.Click
-        frmカレンダー.Show()
+        frm来局予定日.Show()
         Me.Close()
     End Sub
 

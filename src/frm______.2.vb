@@ -37,7 +37,7 @@ Public Class frmリストビュー
         ' Always 29 rows, index 0 to 28. The Down-key handler in dgvカレンダー_KeyDown checks for row
         ' 28, so both must change together.
         For i = 0 To 28
-            datViewDay = DateAdd(DateInterval.Day, i, txtFirstDay.Text)
+            datViewDay = DateAdd(DateInterval.Day, i, CDate(txtFirstDay.Text))
             da = New SqlClient.SqlDataAdapter("SELECT COUNT(*) as 患者数 FROM レセ来局予測データ as r WHERE r.来局予測日 = @day", cn)
             da.SelectCommand.Parameters.AddWithValue("@day", datViewDay)
             da.Fill(ds, "登録済患者")
@@ -77,7 +77,7 @@ Public Class frmリストビュー
         cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
 
         For i = 0 To 28
-            datViewDay = DateAdd(DateInterval.Day, i, txtFirstDay.Text)
+            datViewDay = DateAdd(DateInterval.Day, i, CDate(txtFirstDay.Text))
             da = New SqlClient.SqlDataAdapter("SELECT COUNT(*) as 患者数 FROM レセ来局予測データ as r WHERE r.来局予測日 = @day", cn)
             da.SelectCommand.Parameters.AddWithValue("@day", datViewDay)
             da.Fill(ds, "登録済患者")
@@ -135,13 +135,13 @@ Public Class frmリストビュー
 
     Private Sub frmリストビュー_MouseWheel(sender As Object, e As MouseEventArgs) Handles Me.MouseWheel
         If e.Delta > 0 Then
-            txtFirstDay.Text = DateAdd(DateInterval.Day, -1, txtFirstDay.Text)
+            txtFirstDay.Text = DateAdd(DateInterval.Day, -1, CDate(txtFirstDay.Text))
             If vsbカレンダー.Value > vsbカレンダー.Minimum Then
                 vsbカレンダー.Value -= 1
             End If
             Call カレンダー変更()
         Else
-            txtFirstDay.Text = DateAdd(DateInterval.Day, 1, txtFirstDay.Text)
+            txtFirstDay.Text = DateAdd(DateInterval.Day, 1, CDate(txtFirstDay.Text))
             If vsbカレンダー.Value < vsbカレンダー.Maximum Then
                 vsbカレンダー.Value += 1
             End If
@@ -396,13 +396,13 @@ Public Class frmリストビュー
 
     Private Sub dgvカレンダー_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvカレンダー.KeyDown
         If e.KeyCode = Keys.Up And dgvカレンダー.CurrentCell.RowIndex = 0 Then
-            txtFirstDay.Text = DateAdd(DateInterval.Day, -1, txtFirstDay.Text)
+            txtFirstDay.Text = DateAdd(DateInterval.Day, -1, CDate(txtFirstDay.Text))
             If vsbカレンダー.Value > vsbカレンダー.Minimum Then
                 vsbカレンダー.Value -= 1
             End If
             Call カレンダー変更()
         ElseIf e.KeyCode = Keys.Down And dgvカレンダー.CurrentCell.RowIndex = 28 Then
-            txtFirstDay.Text = DateAdd(DateInterval.Day, 1, txtFirstDay.Text)
+            txtFirstDay.Text = DateAdd(DateInterval.Day, 1, CDate(txtFirstDay.Text))
             If vsbカレンダー.Value < vsbカレンダー.Maximum Then
                 vsbカレンダー.Value += 1
             End If
