@@ -1,0 +1,39 @@
+<Collection("db")>
+Public Class DBSettingTests
+
+    <Fact>
+    Public Sub SetupCreatesTheDatabaseAndTablesOnceAndSaysSo()
+        File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
+        Directory.CreateDirectory(Path.Combine(Ui.Folder, "db"))
+        For Each f In Directory.GetFiles(Path.Combine(Ui.Folder, "db"), "RDB*")
+            File.Delete(f)
+        Next
+        Assert.Equal({"DBSetting", "データベースを作成・追加しました"}, Db.Setup())
+        Assert.Contains("<strDBLocation>" & Db.Location & "</strDBLocation>", File.ReadAllText(Path.Combine(Ui.Folder, "C:\DBSetting.xml")))
+        For Each table In {"レセ患者基本情報", "レセ患者登録", "レセ来局情報", "レセ来局予測データ", "レセ全患者来局予測データ", "レセ非営業日", "レセコメントマスター", "レセ患者コメント"}
+            Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM " & table))
+        Next
+        Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, Db.Setup())
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyFieldIsRefused()
+        Dim seen = Db.Setup("")
+        Assert.Equal({"DBSetting", "データを入力してください"}, seen)
+    End Sub
+
+    <Fact>
+    Public Sub AServerThatDoesNotAnswerGivesTheFailureMessage()
+        Dim closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        closed.Start()
+        Dim port = CType(closed.LocalEndpoint, Net.IPEndPoint).Port
+        closed.Stop()
+        Try
+            Dim seen = Db.Setup("127.0.0.1," & port)
+            Assert.Equal(2, seen.Count)
+            Assert.StartsWith("データベースの作成に失敗しました。", seen(1))
+        Finally
+            Db.WriteSetting(Db.Location)
+        End Try
+    End Sub
+End Class

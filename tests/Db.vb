@@ -1,0 +1,74 @@
+Imports System.Data.SqlClient
+
+' Starts the SQL Server stand-in for this test run, on a free port with a data folder of its own,
+' and points the program's settings file at it.
+Public Module Db
+    Private ReadOnly server As Process = StartServer()
+    Public ReadOnly Location As String = "127.0.0.1," & Port
+
+    Private mPort As Integer
+    Public ReadOnly Property Port As Integer
+        Get
+            Return mPort
+        End Get
+    End Property
+
+    Private Function StartServer() As Process
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "SqlServer.exe")
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ --port 0 --data """ & Path.Combine(Ui.Folder, "db") & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim p = Process.Start(info)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()
+        ' It says "listening on 127.0.0.1:PORT, ..." once it listens.
+        Dim line As String
+        Do
+            line = p.StandardOutput.ReadLine()
+        Loop Until line Is Nothing OrElse line.StartsWith("listening on")
+        mPort = Integer.Parse(Text.RegularExpressions.Regex.Match(line, ":(\d+)").Groups(1).Value)
+        Return p
+    End Function
+
+    ' Writes C:\DBSetting.xml for a server location.
+    Public Sub WriteSetting(location As String)
+        File.WriteAllText(Path.Combine(Ui.Folder, "C:\DBSetting.xml"),
+            "<?xml version=""1.0""?><DBLocationClass><strDBLocation>" & location & "</strDBLocation></DBLocationClass>")
+    End Sub
+
+    ' The database setup through the menu's own dialog, on this run's server; returns its messages.
+    Public Function Setup(Optional location As String = Nothing) As List(Of String)
+        Dim seen = Ui.Answer(Sub() Ui.Forms.frmMenu.データベース設定dToolStripMenuItem.PerformClick(),
+                             Sub(f)
+                                 Dim dialog = DirectCast(f, seltetra.DBSetting)
+                                 dialog.txtDBLocation.Text = If(location, Db.Location)
+                                 dialog.btn設定.PerformClick()
+                                 If dialog.Visible Then dialog.Close()
+                             End Sub,
+                             Ui.OK)
+        SqlConnection.ClearAllPools()
+        Return seen
+    End Function
+
+    ' Runs SQL on RDB, for a test's own data.
+    Public Function Execute(sql As String, ParamArray values() As Object) As Integer
+        Using con As New SqlConnection("Data Source=" & Location & ";Initial Catalog=RDB;Integrated Security=true"),
+              cmd As New SqlCommand(sql, con)
+            For i = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            con.Open()
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    ' Reads one value from RDB.
+    Public Function Scalar(sql As String, ParamArray values() As Object) As Object
+        Using con As New SqlConnection("Data Source=" & Location & ";Initial Catalog=RDB;Integrated Security=true"),
+              cmd As New SqlCommand(sql, con)
+            For i = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            con.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+End Module
