@@ -5,12 +5,13 @@ Public Class DBSettingTests
     Public Sub SetupCreatesTheDatabaseAndTablesOnceAndSaysSo()
         File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
         Directory.CreateDirectory(Path.Combine(Ui.Folder, "db"))
+        Data.SqlClient.SqlConnection.ClearAllPools()
         For Each f In Directory.GetFiles(Path.Combine(Ui.Folder, "db"), "RDB*")
             File.Delete(f)
         Next
         Assert.Equal({"DBSetting", "データベースを作成・追加しました"}, Db.Setup())
         Assert.Contains("<strDBLocation>" & Db.Location & "</strDBLocation>", File.ReadAllText(Path.Combine(Ui.Folder, "C:\DBSetting.xml")))
-        For Each table In {"レセ患者基本情報", "レセ患者登録", "レセ来局情報", "レセ来局予測データ", "レセ全患者来局予測データ", "レセ非営業日", "レセコメントマスター", "レセ患者コメント"}
+        For Each table In Db.Tables
             Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM " & table))
         Next
         Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, Db.Setup())

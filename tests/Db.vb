@@ -48,6 +48,18 @@ Public Module Db
         Return seen
     End Function
 
+    Public ReadOnly Tables As String() = {"レセ患者基本情報", "レセ患者登録", "レセ来局情報", "レセ来局予測データ", "レセ全患者来局予測データ", "レセ非営業日", "レセコメントマスター", "レセ患者コメント"}
+
+    ' Points the settings file at this run's server and empties RDB's tables (made once a run
+    ' through the database dialog), for a test's own data.
+    Public Sub Ready()
+        If Not File.Exists(Path.Combine(Ui.Folder, "db", "RDB.sqlite")) Then Setup()
+        WriteSetting(Location)
+        For Each table In Tables
+            Execute("DELETE FROM " & table)
+        Next
+    End Sub
+
     ' Runs SQL on RDB, for a test's own data.
     Public Function Execute(sql As String, ParamArray values() As Object) As Integer
         Using con As New SqlConnection("Data Source=" & Location & ";Initial Catalog=RDB;Integrated Security=true"),
