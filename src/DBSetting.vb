@@ -226,7 +226,7 @@ Public Class DBSetting
                 ' Keyed by pharmacy and patient only, so each patient holds at most one forecast
                 ' row.
                 cmd.ExecuteNonQuery()
-                xmlRead.chkFlg = True
+                Flg = True
             End If
 
             dv = New DataView(ds.Tables("T"), "name='レセ全患者来局予測データ'", "", DataViewRowState.CurrentRows)
@@ -252,7 +252,7 @@ Public Class DBSetting
                                      "PRIMARY KEY (薬局番号, 患者番号))", _
                                      con)
                 cmd.ExecuteNonQuery()
-                xmlRead.chkFlg = True
+                Flg = True
             End If
 
             dv = New DataView(ds.Tables("T"), "name='レセ非営業日'", "", DataViewRowState.CurrentRows)

@@ -15,6 +15,11 @@ Public Class DBSettingTests
             Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM " & table))
         Next
         Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, Db.Setup())
+
+        ' A forecast table alone missing is made again, and said so.
+        Db.Execute("DROP TABLE レセ来局予測データ")
+        Assert.Equal({"DBSetting", "データベースを作成・追加しました"}, Db.Setup())
+        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ来局予測データ"))
     End Sub
 
     <Fact>
