@@ -23,6 +23,28 @@ Public Class DBSettingTests
     End Sub
 
     <Fact>
+    Public Sub StartWithoutTheSettingsFileOpensTheDatabaseDialogFirst()
+        Db.Ready()
+        File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
+        Dim kokuho = "", shaho = ""
+        Dim seen = Ui.Answer(Sub()
+                                 Ui.Forms.frmMenu.Show()
+                                 kokuho = Ui.Forms.frmMenu.txt国保最終日.Text
+                                 shaho = Ui.Forms.frmMenu.txt社保最終日.Text
+                                 Ui.Forms.frmMenu.Close()
+                             End Sub,
+                             Sub(f)
+                                 Dim dialog = DirectCast(f, seltetra.DBSetting)
+                                 dialog.txtDBLocation.Text = Db.Location
+                                 dialog.btn設定.PerformClick()
+                             End Sub,
+                             Ui.OK)
+        Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, seen)
+        Assert.Equal("NoData", kokuho)
+        Assert.Equal("NoData", shaho)
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyFieldIsRefused()
         Dim seen = Db.Setup("")
         Assert.Equal({"DBSetting", "データを入力してください"}, seen)
