@@ -15,7 +15,7 @@ Public Module Db
 
     Private Function StartServer() As Process
         Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "SqlServer.exe")
-        Dim info As New ProcessStartInfo("mono", """" & exe & """ --port 0 --data """ & Path.Combine(Ui.Folder, "db") & """") With {
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ --port 0 --no-browser --data """ & Path.Combine(Ui.Folder, "db") & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Dim p = Process.Start(info)
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()

@@ -6,6 +6,7 @@ Module Program
     Public DataFolder As String
     Public Port As Integer = 1433
     Public Verbose As Boolean
+    Public NoBrowser As Boolean ' a second instance, such as a test's, leaves UDP 1434 to the first
     Public Const Instance As String = "SQLEXPRESS"
 
     Function Main(args As String()) As Integer
@@ -17,12 +18,13 @@ Module Program
                     Case "--port", "-p" : i += 1 : Port = Integer.Parse(args(i))
                     Case "--data", "-d" : i += 1 : DataFolder = Path.GetFullPath(args(i))
                     Case "--verbose", "-v" : Verbose = True
+                    Case "--no-browser" : NoBrowser = True
                     Case Else : Throw New ArgumentException(args(i))
                 End Select
                 i += 1
             End While
         Catch ex As Exception
-            Console.Error.WriteLine("usage: mono SqlServer.exe [--port 1433] [--data FOLDER] [--verbose]")
+            Console.Error.WriteLine("usage: mono SqlServer.exe [--port 1433] [--data FOLDER] [--verbose] [--no-browser]")
             Return 2
         End Try
         Console.OutputEncoding = New UTF8Encoding(False)
@@ -35,7 +37,7 @@ Module Program
             Return 1
         End Try
         Port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        StartBrowser()
+        If Not NoBrowser Then StartBrowser()
         Console.WriteLine("listening on 127.0.0.1:" & Port & ", data in " & DataFolder)
         Do
             Dim client = listener.AcceptTcpClient()
