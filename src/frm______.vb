@@ -184,9 +184,8 @@ Public Class frmコメント編集
     End Sub
 
     Private Sub dgvコメント編集_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvコメント編集.CellClick
-        ' Branches by column index, not name. Reordering the columns in the designer changes which
-        ' click toggles deletion and which opens the colour dialog.
-        If Me.dgvコメント編集.CurrentCell.ColumnIndex = 7 Then
+        ' Branches by column index, not name: 0 is 削除, 7 is カラーピッカー.
+        If Me.dgvコメント編集.CurrentCell.ColumnIndex = 0 Then
             'データベース接続
             Dim sqlConnet As New SqlConnection
             Dim sqlCmdBuilder As SqlCommandBuilder
@@ -243,7 +242,7 @@ Public Class frmコメント編集
             sqlConnet.Close()
 
             Me.再表示()
-        ElseIf Me.dgvコメント編集.CurrentCell.ColumnIndex = 0 Then
+        ElseIf Me.dgvコメント編集.CurrentCell.ColumnIndex = 7 Then
             Dim cd As New ColorDialog
             ' Starts from the back colour that 再表示 set on the colour code cell.
             cd.Color = Me.dgvコメント編集("カラーコード", Me.dgvコメント編集.CurrentCell.RowIndex).Style.BackColor
