@@ -49,6 +49,7 @@ Public Class CommentMasterTests
                                 f.btn再表示.PerformClick()
                                 comments = Column(grid, "コメント")
                                 NonBusinessDayTests.ClickCell(grid, 7, 0)
+                                f.btn再表示.PerformClick()
                                 back = grid("カラーコード", 0).Style.BackColor
                                 NonBusinessDayTests.ClickCell(grid, 0, 0)
                                 NonBusinessDayTests.ClickCell(grid, 0, 0)

@@ -65,6 +65,7 @@ Public Class NonBusinessDayTests
                                 AddDate(f, "5", "3", "")
                             End Sub, Ui.OK)
         Assert.Equal(New Date(y, 5, 3).ToString("yyyy/MM/dd(ddd)") & "祝日はすでに登録されています", seen(1))
+        Assert.Equal(1, Db.Scalar("SELECT COUNT(*) FROM レセ非営業日 WHERE 非営業日 = @p0", New Date(y, 5, 3)))
         Assert.Equal(1, Db.Scalar("SELECT COUNT(*) FROM レセ非営業日"))
         Assert.Equal("祝日", Db.Scalar("SELECT 名称 FROM レセ非営業日 WHERE 薬局番号 = '1234567'"))
     End Sub
