@@ -27,11 +27,15 @@ Public Class DBSettingTests
         Db.Ready()
         File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
         Dim kokuho = "", shaho = ""
+        Dim closed = False
         Dim seen = Ui.Answer(Sub()
-                                 Ui.Forms.frmMenu.Show()
-                                 kokuho = Ui.Forms.frmMenu.txt国保最終日.Text
-                                 shaho = Ui.Forms.frmMenu.txt社保最終日.Text
-                                 Ui.Forms.frmMenu.Close()
+                                 Dim menu = Ui.Forms.frmMenu
+                                 menu.Show()
+                                 kokuho = menu.txt国保最終日.Text
+                                 shaho = menu.txt社保最終日.Text
+                                 ' 終了 closes the menu, the program's last form.
+                                 menu.終了qToolStripMenuItem.PerformClick()
+                                 closed = menu.IsDisposed
                              End Sub,
                              Sub(f)
                                  Dim dialog = DirectCast(f, seltetra.DBSetting)
@@ -42,6 +46,7 @@ Public Class DBSettingTests
         Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, seen)
         Assert.Equal("NoData", kokuho)
         Assert.Equal("NoData", shaho)
+        Assert.True(closed)
     End Sub
 
     <Fact>
