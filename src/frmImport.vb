@@ -70,7 +70,7 @@ Public Class frmImport
             currentRow = myFileReader.ReadFields()
 
             ' The header must start with "YK" and carry a 7-character pharmacy code.
-            If Not (currentRow(0) = "YK") Or currentRow(4).Length <> 7 Then
+            If Not (currentRow(0) = "YK") OrElse currentRow(4).Length <> 7 Then
                 MsgBox("レセプトオンラインデータではありません。" & vbCrLf & "データを確認してください")
                 Exit Sub
             End If
