@@ -10,6 +10,10 @@ Public Class frmMenu
 
     Private Sub btnレセデータ取り込み_Click(sender As System.Object, e As System.EventArgs) Handles btnレセデータ取り込み.Click
         frmImport.ShowDialog()
+        'リストの再作成
+        レセデータリスト作成()
+        txt国保最終日.Text = xmlRead.国保最終調剤日()
+        txt社保最終日.Text = xmlRead.社保最終調剤日()
     End Sub
 
     Private Sub frmMenu_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
