@@ -7,13 +7,11 @@ Public Class ImportTests
         Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "..", "..", "..", "data", name))
     End Function
 
-    ' A copy of the 社保 file with another header line, in the run's folder.
-    Private Shared Function WithHeader(header As String) As String
-        Dim enc = Text.Encoding.GetEncoding("Shift_JIS")
-        Dim lines = File.ReadAllLines(DataFile("shaho.CYO"), enc)
-        lines(0) = header
-        Dim target = Path.Combine(Ui.Folder, "header.CYO")
-        File.WriteAllLines(target, lines, enc)
+    ' A copy of the 社保 file with one text replaced, in the run's folder.
+    Private Shared Function Changed(text As String, replacement As String) As String
+        Dim enc = Global.System.Text.Encoding.GetEncoding("Shift_JIS")
+        Dim target = Path.Combine(Ui.Folder, "changed.CYO")
+        File.WriteAllText(target, File.ReadAllText(DataFile("shaho.CYO"), enc).Replace(text, replacement), enc)
         Return target
     End Function
 
@@ -35,14 +33,61 @@ Public Class ImportTests
 
     ' Opens the menu as the program starts it, runs a step on it, and closes it.
     Private Shared Sub WithMenu(action As Action(Of seltetra.frmMenu))
+        Dim menu As seltetra.frmMenu = Nothing
         Ui.Run(Sub()
-                   Ui.Forms.frmMenu.Show()
+                   menu = Ui.Forms.frmMenu
+                   menu.Show()
                    Application.DoEvents()
                End Sub)
         Try
-            action(Ui.Forms.frmMenu)
+            action(menu)
         Finally
-            Ui.Run(Sub() Ui.Forms.frmMenu.Close())
+            Ui.Run(Sub() menu.Close())
+        End Try
+    End Sub
+
+    ' The menu's grid as "shown month payer" lines, then the last 社保 and 国保 dates.
+    Private Shared Function Shown(menu As seltetra.frmMenu) As String()
+        Dim lines As New List(Of String)
+        Ui.Run(Sub()
+                   For Each r As DataGridViewRow In menu.dgvレセデータ.Rows
+                       lines.Add(r.Cells("調剤年月").Value & " " & r.Cells("支払機関名").Value)
+                   Next
+                   lines.Add("社保 " & menu.txt社保最終日.Text)
+                   lines.Add("国保 " & menu.txt国保最終日.Text)
+               End Sub)
+        Return lines.ToArray()
+    End Function
+
+    ' A click on the 削除 button of a row of the menu's grid.
+    Private Shared Function Delete(menu As seltetra.frmMenu, row As Integer, ParamArray answers() As Action(Of Form)) As List(Of String)
+        Return Ui.Answer(Sub()
+                             menu.dgvレセデータ.CurrentCell = menu.dgvレセデータ(0, row)
+                             GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(menu.dgvレセデータ, {New DataGridViewCellEventArgs(0, row)})
+                         End Sub, answers)
+    End Function
+
+    <Fact>
+    Public Sub StartWithoutTheSettingsFileAsksForTheDatabaseFirst()
+        Db.Ready()
+        File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
+        Dim menu As seltetra.frmMenu = Nothing
+        Dim seen = Ui.Answer(Sub()
+                                 menu = Ui.Forms.frmMenu
+                                 menu.Show()
+                                 Application.DoEvents()
+                             End Sub,
+                             Sub(f)
+                                 Dim dialog = DirectCast(f, seltetra.DBSetting)
+                                 dialog.txtDBLocation.Text = Db.Location
+                                 dialog.btn設定.PerformClick()
+                             End Sub,
+                             Ui.OK)
+        Try
+            Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, seen)
+            Assert.Equal({"社保 NoData", "国保 NoData"}, Shown(menu))
+        Finally
+            Ui.Run(Sub() menu.Close())
         End Try
     End Sub
 
@@ -77,20 +122,47 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub ImportRefusesNoFileAForeignFileAnUnknownPayerAndACancel()
+    Public Sub ImportRefusesNoFileAForeignFileAnUnknownPayerACancelAndANoAtAGap()
         Db.Ready()
         WithMenu(Sub(menu)
                      Assert.Equal({"読み込むファイルを指定してください"}, Import("", Ui.OK))
                      Dim notYK = Path.Combine(Ui.Folder, "list.txt")
                      File.WriteAllText(notYK, "患者一覧" & vbCrLf & "1,山田" & vbCrLf)
                      Assert.Equal({"レセプトオンラインデータではありません。" & vbCrLf & "データを確認してください"}, Import(notYK, Ui.OK))
-                     Assert.Equal({"レセプトオンラインデータではありません。" & vbCrLf & "データを確認してください"}, Import(WithHeader("YK,1,13,4,123456,さくら薬局,50604,00,0312345678"), Ui.OK))
-                     Assert.Equal({"支払機関がわかりません" & vbCrLf & "データを確認してください"}, Import(WithHeader("YK,3,13,4,1234567,さくら薬局,50604,00,0312345678"), Ui.OK))
+                     Assert.Equal({"レセプトオンラインデータではありません。" & vbCrLf & "データを確認してください"}, Import(Changed(",1234567,", ",123456,"), Ui.OK))
+                     Assert.Equal({"支払機関がわかりません" & vbCrLf & "データを確認してください"}, Import(Changed("YK,1,", "YK,3,"), Ui.OK))
                      Dim seen = Import(DataFile("kokuho.CYO"), Ui.Cancel, Ui.OK)
                      Assert.Contains("保険者:国民健康保険団体連合会", seen(0))
                      Assert.Equal("読み込みをキャンセルしました", seen(1))
+                     Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ来局情報"))
+                     ' A gap in the receipt numbers asks; No stops with what was written so far.
+                     seen = Import(Changed("RE,2,", "RE,3,"), Ui.OK, Sub(f) f.DialogResult = DialogResult.No)
+                     Assert.Equal("レセプト番号が続き番号ではありませんが、処理を継続しますか", seen(1))
                  End Sub)
-        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ患者基本情報"))
-        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ来局情報"))
+        Assert.Equal("P001", Db.Scalar("SELECT 患者番号 FROM レセ患者基本情報"))
+        Assert.Equal(2, Db.Scalar("SELECT COUNT(*) FROM レセ来局情報"))
+    End Sub
+
+    <Fact>
+    Public Sub MenuListsTheHeldMonthsAndLastDatesAndDeletesOneAfterOK()
+        Db.Ready()
+        Dim both = {"0604 社会保険診療報酬支払基金", "0604 国民健康保険団体連合会", "社保 2024/03/11", "国保 2024/03/22"}
+        WithMenu(Sub(menu)
+                     Assert.Equal({"社保 NoData", "国保 NoData"}, Shown(menu))
+                     Import(DataFile("shaho.CYO"), Ui.OK, Ui.OK)
+                     Import(DataFile("kokuho.CYO"), Ui.OK, Ui.OK)
+                     Assert.Equal(both, Shown(menu))
+                 End Sub)
+        Assert.Equal(4, Db.Scalar("SELECT COUNT(*) FROM レセ来局情報"))
+        ' As the program starts with them
+        WithMenu(Sub(menu)
+                     Assert.Equal(both, Shown(menu))
+                     Assert.Equal({"(0604)「国民健康保険団体連合会」のデータを削除します", "キャンセルしました"}, Delete(menu, 1, Ui.Cancel, Ui.OK))
+                     Assert.Equal(both, Shown(menu))
+                     Assert.Equal({"(0604)「国民健康保険団体連合会」のデータを削除します"}, Delete(menu, 1, Ui.OK))
+                     Assert.Equal({"0604 社会保険診療報酬支払基金", "社保 2024/03/11", "国保 NoData"}, Shown(menu))
+                 End Sub)
+        Assert.Equal(3, Db.Scalar("SELECT COUNT(*) FROM レセ来局情報"))
+        Assert.Equal(3, Db.Scalar("SELECT COUNT(*) FROM レセ患者基本情報"))
     End Sub
 End Class
