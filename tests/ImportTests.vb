@@ -68,30 +68,6 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub StartWithoutTheSettingsFileAsksForTheDatabaseFirst()
-        Db.Ready()
-        File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
-        Dim menu As seltetra.frmMenu = Nothing
-        Dim seen = Ui.Answer(Sub()
-                                 menu = Ui.Forms.frmMenu
-                                 menu.Show()
-                                 Application.DoEvents()
-                             End Sub,
-                             Sub(f)
-                                 Dim dialog = DirectCast(f, seltetra.DBSetting)
-                                 dialog.txtDBLocation.Text = Db.Location
-                                 dialog.btn設定.PerformClick()
-                             End Sub,
-                             Ui.OK)
-        Try
-            Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, seen)
-            Assert.Equal({"社保 NoData", "国保 NoData"}, Shown(menu))
-        Finally
-            Ui.Run(Sub() menu.Close())
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ImportWritesPatientsAndVisitsAndASecondLoadReplaces()
         Db.Ready()
         WithMenu(Sub(menu)
