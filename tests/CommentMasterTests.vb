@@ -5,14 +5,7 @@ Public Class CommentMasterTests
     ' Opens the form from the menu, runs a step on it and closes it; the further answers go to the
     ' modal forms the step opens. Returns what was seen.
     Private Shared Function WithForm(work As Action(Of seltetra.frmコメント編集), ParamArray answers() As Action(Of Form)) As List(Of String)
-        Return Ui.Answer(Sub() Ui.Forms.frmMenu.コメント編集cToolStripMenuItem.PerformClick(),
-                         New Action(Of Form)() {Sub(f)
-                                                    Try
-                                                        work(DirectCast(f, seltetra.frmコメント編集))
-                                                    Finally
-                                                        f.Close()
-                                                    End Try
-                                                End Sub}.Concat(answers).ToArray())
+        Return Ui.WithDialog(Sub() Ui.Forms.frmMenu.コメント編集cToolStripMenuItem.PerformClick(), work, answers)
     End Function
 
     ' Types a value into a cell and leaves it, as the user does.

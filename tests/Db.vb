@@ -62,25 +62,22 @@ Public Module Db
 
     ' Runs SQL on RDB, for a test's own data.
     Public Function Execute(sql As String, ParamArray values() As Object) As Integer
-        Using con As New SqlConnection("Data Source=" & Location & ";Initial Catalog=RDB;Integrated Security=true"),
-              cmd As New SqlCommand(sql, con)
-            For i = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            con.Open()
-            Return cmd.ExecuteNonQuery()
-        End Using
+        Return Command(sql, values, Function(cmd) cmd.ExecuteNonQuery())
     End Function
 
     ' Reads one value from RDB.
     Public Function Scalar(sql As String, ParamArray values() As Object) As Object
+        Return Command(sql, values, Function(cmd) cmd.ExecuteScalar())
+    End Function
+
+    Private Function Command(Of T)(sql As String, values() As Object, use As Func(Of SqlCommand, T)) As T
         Using con As New SqlConnection("Data Source=" & Location & ";Initial Catalog=RDB;Integrated Security=true"),
               cmd As New SqlCommand(sql, con)
             For i = 0 To values.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, values(i))
             Next
             con.Open()
-            Return cmd.ExecuteScalar()
+            Return use(cmd)
         End Using
     End Function
 End Module

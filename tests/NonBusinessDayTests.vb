@@ -8,14 +8,7 @@ Public Class NonBusinessDayTests
         For Each p In pharmacies
             Db.Execute("INSERT INTO レセ患者基本情報 (薬局番号, 患者番号, 患者氏名) VALUES (@p0, '1', '患者')", p)
         Next
-        Return Ui.Answer(Sub() Ui.Forms.frmMenu.非営業日ToolStripMenuItem.PerformClick(),
-                         New Action(Of Form)() {Sub(f)
-                              Try
-                                  work(DirectCast(f, seltetra.frm非営業日設定))
-                              Finally
-                                  f.Close()
-                              End Try
-                          End Sub}.Concat(answers).ToArray())
+        Return Ui.WithDialog(Sub() Ui.Forms.frmMenu.非営業日ToolStripMenuItem.PerformClick(), work, answers)
     End Function
 
     Private Shared Sub AddDate(f As seltetra.frm非営業日設定, month As String, day As String, name As String)

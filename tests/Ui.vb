@@ -93,6 +93,18 @@ Public Module Ui
         Return seen
     End Function
 
+    ' Opens a dialog, runs a step on it and closes it; the further answers go to the modal forms
+    ' that the step opens. Returns what was seen.
+    Public Function WithDialog(Of T As Form)(open As Action, work As Action(Of T), ParamArray answers() As Action(Of Form)) As List(Of String)
+        Return Answer(open, New Action(Of Form)() {Sub(f)
+                                                       Try
+                                                           work(DirectCast(f, T))
+                                                       Finally
+                                                           f.Close()
+                                                       End Try
+                                                   End Sub}.Concat(answers).ToArray())
+    End Function
+
     ' Answers of a message box.
     Public ReadOnly OK As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.OK
     Public ReadOnly Cancel As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.Cancel
