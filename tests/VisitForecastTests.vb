@@ -1,0 +1,170 @@
+' Jobs 6, 8, 9 and 10: the visit forecast, its list, the calendar view and the two list views.
+<Collection("db")>
+Public Class VisitForecastTests
+    Private Const Ph = "1234567"
+    Private Shared ReadOnly Today As Date = Date.Today
+
+    ' A patient in レセ患者基本情報, registered (レセ患者登録) unless told otherwise.
+    Private Shared Sub Patient(no As String, name As String, Optional registered As Boolean = True)
+        Db.Execute("INSERT INTO レセ患者基本情報 (薬局番号, 患者番号, 患者氏名) VALUES (@p0, @p1, @p2)", Ph, no, name)
+        If registered Then Db.Execute("INSERT INTO レセ患者登録 (薬局番号, 患者番号, 患者氏名, 登録日, 登録者) VALUES (@p0, @p1, @p2, @p3, '薬剤師')", Ph, no, name, Today)
+    End Sub
+
+    ' A visit dispensed on a day (from today) for a number of days, of a 剤形コード and payer.
+    Private Shared Sub Visit(no As String, day As Integer, days As Integer, Optional form As String = "1", Optional payer As String = "1")
+        Db.Execute("INSERT INTO レセ来局情報 (薬局番号, 患者番号, 支払機関コード, 医療機関名, 調剤年月, 処方番号, 処方箋受付回, 剤形コード, 医師名, 処方日, 調剤日, 調剤数量)" &
+                   " VALUES (@p0, @p1, @p2, '中央病院', '50601', '01', 1, @p3, '山田', @p4, @p4, @p5)", Ph, no, payer, form, Today.AddDays(day), days)
+    End Sub
+
+    Private Shared Sub Comment(no As Integer, priority As Integer, text As String, abbr As String, color As Object, Optional fixed As Boolean = False)
+        Db.Execute("INSERT INTO レセコメントマスター (コメント番号, 優先順位, コメント, 略称, 固定コメント, カラーコード, 削除) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)",
+                   no, priority, text, abbr, fixed, If(color, DBNull.Value))
+    End Sub
+
+    Private Shared Function Forecast(no As String, Optional table As String = "レセ来局予測データ") As Object
+        Return Db.Scalar("SELECT 来局予測日 FROM " & table & " WHERE 薬局番号 = @p0 AND 患者番号 = @p1", Ph, no)
+    End Function
+
+    ' Opens a screen with its menu button, as the user does, runs the steps on it and closes it;
+    ' closing it shows the menu again, which is closed too.
+    Private Shared Sub OnScreen(Of T As Form)(button As Func(Of seltetra.frmMenu, Control), steps As Action(Of T))
+        Dim shown As Form = Nothing
+        Try
+            Ui.Run(Sub()
+                       Ui.Forms.frmMenu.Show()
+                       DirectCast(button(Ui.Forms.frmMenu), Button).PerformClick()
+                       Application.DoEvents()
+                       shown = Application.OpenForms.Cast(Of Form)().Last()
+                   End Sub)
+            steps(DirectCast(shown, T))
+        Finally
+            Ui.Run(Sub()
+                       For Each open In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+                           open.Close()
+                           Application.DoEvents()
+                       Next
+                       Ui.Forms.frmMenu.Close()
+                   End Sub)
+        End Try
+    End Sub
+
+    ' The rows of a grid as "patient:value" of a column, a date as its days from today.
+    Private Shared Function Rows(grid As DataGridView, column As String) As String()
+        Dim list As New List(Of String)
+        For Each r As DataGridViewRow In grid.Rows
+            Dim v = r.Cells(column).Value
+            list.Add(r.Cells("患者番号").Value & ":" & If(TypeOf v Is Date, CStr(DateDiff(DateInterval.Day, Today, v)), CStr(v)))
+        Next
+        Return list.ToArray()
+    End Function
+
+    ' Each row's comment, カラー and the comment cell's colour.
+    Private Shared Function Tags(grid As DataGridView) As String()
+        Dim list As New List(Of String)
+        For Each r As DataGridViewRow In grid.Rows
+            list.Add(r.Cells("コメント").Value & "/" & r.Cells("カラー").Value & "/" & r.Cells("コメント").Style.BackColor.Name)
+        Next
+        Return list.ToArray()
+    End Function
+
+    ' Calls a non-public method of a control, as the user's mouse or keys would.
+    Private Shared Sub Fire(control As Object, name As String, arg As Object)
+        control.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {arg.GetType()}, Nothing).Invoke(control, {arg})
+    End Sub
+
+    ' Right-clicks a row of a grid and picks an item of the menu it brings.
+    Private Shared Function Tag(grid As DataGridView, row As Integer, item As Integer, ParamArray answers() As Action(Of Form)) As List(Of String)
+        Return Ui.Answer(Sub()
+                             Dim needed As New DataGridViewCellContextMenuStripNeededEventArgs(0, row)
+                             Fire(grid, "OnCellContextMenuStripNeeded", needed)
+                             Fire(needed.ContextMenuStrip, "SetSourceControl", grid)
+                             Fire(needed.ContextMenuStrip, "OnItemClicked", New ToolStripItemClickedEventArgs(needed.ContextMenuStrip.Items(item)))
+                             needed.ContextMenuStrip.Close()
+                             Application.DoEvents()
+                         End Sub, answers)
+    End Function
+
+    <Fact>
+    Public Sub ScheduleListForecastsRegisteredPatientsFromTheMenu()
+        Db.Ready()
+        Patient("1", "七日") : Visit("1", -7, 7)
+        Patient("2", "十日") : Visit("2", -3, 10) : Visit("2", -1, 3, "5")
+        Patient("3", "十四日") : Visit("3", -14, 14, "8")
+        Patient("4", "五日") : Visit("4", -1, 5)
+        Patient("5", "未登録", False) : Visit("5", -1, 5)
+        Dim all = {""}, ranged = {""}
+        OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
+            Sub(f) Ui.Run(Sub()
+                              all = Rows(f.dgv来局予定者一覧, "来局予測日")
+                              f.chk日付制限.Checked = True
+                              f.dtp開始日.Value = Today.AddDays(1)
+                              f.dtp終了日.Value = Today.AddDays(10)
+                              ranged = Rows(f.dgv来局予定者一覧, "来局予測日")
+                          End Sub))
+        Assert.Equal({"1:0", "3:0", "2:4", "4:4"}, all.OrderBy(Function(s) s.Substring(2) & s))
+        Assert.Equal({"2:4", "4:4"}, ranged.OrderBy(Function(s) s))
+        Assert.Equal("一包化", Db.Scalar("SELECT 剤形コード FROM レセ来局予測データ WHERE 患者番号 = '3'"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewerVisitReplacesAReachedForecastAndDropsNonFixedComments()
+        Db.Ready()
+        Comment(1, 1, "固定", "固", "Red", True)
+        Comment(2, 2, "一時", "一", "Blue")
+        Patient("1", "到達") : Visit("1", -1, 7)
+        Patient("2", "未到達") : Visit("2", -1, 7)
+        For Each no In {"1", "2"}
+            Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 患者氏名, 調剤日, 調剤数量, 来局予測日, コメント, カラー) VALUES (@p0, @p1, '旧', @p2, 14, @p3, '固一', 'Red')",
+                       Ph, no, Today.AddDays(-20), Today.AddDays(If(no = "1", -1, 3)))
+            Db.Execute("INSERT INTO レセ患者コメント (薬局番号, 患者番号, コメント番号) SELECT @p0, @p1, コメント番号 FROM レセコメントマスター", Ph, no)
+        Next
+        Dim dates = {""}, comments = {""}
+        OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
+            Sub(f) Ui.Run(Sub()
+                              dates = Rows(f.dgv来局予定者一覧, "来局予測日")
+                              comments = Rows(f.dgv来局予定者一覧, "コメント")
+                          End Sub))
+        Assert.Equal({"2:3", "1:6"}, dates)
+        Assert.Equal({"2:固一", "1:固"}, comments)
+        Assert.Equal(3, Db.Scalar("SELECT COUNT(*) FROM レセ患者コメント"))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleListTagsAPatientAndRemovesTheTagAfterOK()
+        Db.Ready()
+        Comment(1, 2, "要注意", "注", "ffff0000")
+        Comment(2, 1, "粉砕", "粉", "Blue")
+        Patient("1", "一郎") : Visit("1", -1, 7)
+        Dim seen As New List(Of String), shown As New List(Of String)
+        OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
+            Sub(f)
+                ' Adding asks nothing; removing asks first.
+                Dim answers = {Ui.OK, Ui.OK, Ui.Cancel, Ui.OK, Ui.OK}
+                For Each i In {0, 1, 2, 3, 4}
+                    seen.AddRange(Tag(f.dgv来局予定者一覧, 0, {1, 0, 0, 0, 1}(i), answers(i)))
+                    Ui.Run(Sub() shown.AddRange(Tags(f.dgv来局予定者一覧)))
+                Next
+            End Sub)
+        Assert.Equal({"注/ffff0000/ffff0000", "粉注/Blue/Blue", "粉注/Blue/Blue", "注/ffff0000/ffff0000", "//White"}, shown)
+        Assert.Equal({"[2] 粉砕 [ 粉 ]を削除します", "[2] 粉砕 [ 粉 ]を削除します", "[1] 要注意 [ 注 ]を削除します"}, seen)
+        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ患者コメント"))
+    End Sub
+
+    <Fact>
+    Public Sub CalendarViewListsThePatientsOfAPickedDay()
+        Db.Ready()
+        Patient("1", "一郎") : Visit("1", -7, 14, payer:="2")
+        Patient("2", "二郎") : Visit("2", -3, 10)
+        Patient("3", "三郎") : Visit("3", -2, 9)
+        Dim listed = {""}, dates = ""
+        OnScreen(Of seltetra.frm来局予定日)(Function(m) m.btn来局カレンダー,
+            Sub(f) Ui.Run(Sub()
+                              dates = f.txt社保最終日.Text & "/" & f.txt国保最終日.Text
+                              f.mcカレンダー.SetDate(Today.AddDays(4))
+                              Fire(f.mcカレンダー, "OnDateSelected", New DateRangeEventArgs(Today.AddDays(4), Today.AddDays(4)))
+                              listed = Rows(f.dgv来局患者リスト, "患者氏名")
+                          End Sub))
+        Assert.Equal(CStr(Today.AddDays(-2)) & "/" & CStr(Today.AddDays(-7)), dates)
+        Assert.Equal({"2:二郎"}, listed)
+    End Sub
+End Class
