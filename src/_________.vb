@@ -333,8 +333,8 @@ Public Class frm全患者リストビュー
         If datable.Rows.Count = 0 Then
 
             r = datable.NewRow()
-            r("薬局番号") = CInt(strCompanyID)
-            r("患者番号") = CInt(strPatientID)
+            r("薬局番号") = strCompanyID
+            r("患者番号") = strPatientID
             r("コメント番号") = i
             datable.Rows.Add(r)
             objDa.Update(datable)

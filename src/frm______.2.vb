@@ -308,8 +308,8 @@ Public Class frmリストビュー
             ' an existing one is deleted only after OK.
             If dt.Rows.Count = 0 Then
                 dr = dt.NewRow
-                dr("薬局番号") = CInt(dgvPharmacyNo)
-                dr("患者番号") = CInt(dgvPatientNo)
+                dr("薬局番号") = dgvPharmacyNo
+                dr("患者番号") = dgvPatientNo
                 dr("コメント番号") = intComNo
                 dt.Rows.Add(dr)
                 da.Update(dt)

@@ -285,8 +285,8 @@ Public Class frm来局予定一覧
         'データセットがからであるかの確認
         If dt.Rows.Count = 0 Then
             dr = dt.NewRow
-            dr.Item("薬局番号") = CInt(pt薬局)
-            dr.Item("患者番号") = CInt(pt番号)
+            dr.Item("薬局番号") = pt薬局
+            dr.Item("患者番号") = pt番号
             dr.Item("コメント番号") = cm番号
             dt.Rows.Add(dr)
             da.Update(dt)
