@@ -1,7 +1,7 @@
 ' Jobs 6, 8, 9 and 10: the visit forecast, its list, the calendar view and the two list views.
 <Collection("db")>
 Public Class VisitForecastTests
-    Private Const Ph = "1234567"
+    Private Const Ph = "0123456"
     Private Shared ReadOnly Today As Date = Date.Today
 
     ' A patient in レセ患者基本情報, registered (レセ患者登録) unless told otherwise.
@@ -166,5 +166,148 @@ Public Class VisitForecastTests
                           End Sub))
         Assert.Equal(CStr(Today.AddDays(-2)) & "/" & CStr(Today.AddDays(-7)), dates)
         Assert.Equal({"2:二郎"}, listed)
+    End Sub
+
+    <Fact>
+    Public Sub ListViewShowsTwentyNineDaysWithCountsColoursAndTheDaysPatients()
+        Db.Ready()
+        Comment(1, 1, "要注意", "注", "ffff0000")
+        Patient("1", "一郎") : Visit("1", -7, 7)
+        Patient("2", "二郎") : Visit("2", -4, 7)
+        Patient("3", "三郎") : Visit("3", -4, 7)
+        Db.Execute("INSERT INTO レセ患者コメント (薬局番号, 患者番号, コメント番号) VALUES (@p0, '2', 1)", Ph)
+        Db.Execute("INSERT INTO レセ非営業日 (薬局番号, 非営業日, 名称) VALUES (@p0, @p1, '休み')", Ph, Today.AddDays(2))
+        Dim days As New List(Of String), listed = {""}, tagged = {""}
+        OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
+            Sub(f) Ui.Run(Sub()
+                              For Each r As DataGridViewRow In f.dgvカレンダー.Rows
+                                  Dim d As Date = r.Cells("日付").Value
+                                  days.Add(DateDiff(DateInterval.Day, Today, d) & ":" & r.Cells("患者数").Value & ":" & r.Cells("日付").Style.ForeColor.Name & ":" &
+                                           r.Cells("日付").Style.BackColor.Name & ":" & (d.DayOfWeek = DayOfWeek.Saturday))
+                              Next
+                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
+                              Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
+                              listed = Rows(f.dgv患者リスト, "患者氏名")
+                              tagged = Tags(f.dgv患者リスト)
+                          End Sub))
+        Assert.Equal(29, days.Count)
+        Assert.Equal("0:1:Black:Orange:False", days(0).Replace("True", "False").Replace("Blue", "Black"))
+        Assert.StartsWith("2::Red:", days(2))
+        Assert.StartsWith("3:2:", days(3))
+        Assert.All(days.Where(Function(d) Not d.StartsWith("2:") AndAlso Not d.StartsWith("0:")), Sub(d) Assert.Equal(d.EndsWith("True"), d.Contains(":Blue:")))
+        Assert.Equal({"2:二郎", "3:三郎"}, listed)
+        Assert.Equal({"注/ffff0000/ffff0000", "//White"}, tagged)
+    End Sub
+
+    <Fact>
+    Public Sub ListViewMovesTheDaysWithTheScrollBarTheWheelAndTheArrowKeysAtTheEnds()
+        Db.Ready()
+        Dim firsts As New List(Of String)
+        OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
+            Sub(f) Ui.Run(Sub()
+                              Dim first = Sub() firsts.Add(DateDiff(DateInterval.Day, Today, f.dgvカレンダー("日付", 0).Value) & "/" & DateDiff(DateInterval.Day, Today, f.dgvカレンダー("日付", 28).Value))
+                              f.vsbカレンダー.Value = 5
+                              Fire(f.vsbカレンダー, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 5)) : first()
+                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
+                              Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)) : first()
+                              Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)) : first()
+                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Up)) : first()
+                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 28)
+                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
+                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
+                          End Sub))
+        Assert.Equal({"5/33", "6/34", "5/33", "4/32", "5/33", "6/34"}, firsts)
+    End Sub
+
+    <Fact>
+    Public Sub ListViewTagsAPatientAndReleasesARegistrationAfterOK()
+        Db.Ready()
+        Comment(1, 1, "要注意", "注", "Red")
+        Patient("1", "一郎") : Visit("1", -7, 7)
+        Patient("2", "二郎") : Visit("2", -7, 7)
+        Dim seen As New List(Of String), tagged = {""}, listed = {""}, count As Object = Nothing
+        OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
+            Sub(f)
+                Ui.Run(Sub()
+                           f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
+                           Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+                       End Sub)
+                Tag(f.dgv患者リスト, 1, 0)
+                Ui.Run(Sub() tagged = Tags(f.dgv患者リスト))
+                seen.AddRange(Ui.Answer(Sub() f.btn患者登録解除.PerformClick(), Ui.OK))
+                For Each reply In {Ui.Cancel, Ui.OK}
+                    seen.AddRange(Ui.Answer(Sub()
+                                                f.dgv患者リスト.CurrentCell = f.dgv患者リスト(0, 0)
+                                                f.btn患者登録解除.PerformClick()
+                                            End Sub, reply))
+                Next
+                Ui.Run(Sub()
+                           listed = Rows(f.dgv患者リスト, "患者氏名")
+                           count = f.dgvカレンダー("患者数", 0).Value
+                       End Sub)
+            End Sub)
+        Assert.Equal({"//White", "注/Red/Red"}, tagged)
+        Assert.Equal({"患者を選択してください", "一郎 様の登録を解除します", "一郎 様の登録を解除します"}, seen)
+        Assert.Equal({"2:二郎"}, listed)
+        Assert.Equal(1, count)
+        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ患者登録 WHERE 患者番号 = '1'"))
+        Assert.Null(Forecast("1"))
+    End Sub
+
+    <Fact>
+    Public Sub AllPatientsListViewIsRefusedFromTheMenuWithoutTheFileOrWithAWrongCode()
+        Db.Ready()
+        Dim file = Path.Combine(Ui.Folder, "C:\ReseOnlineRegistration.xml")
+        Dim seen As New List(Of String)
+        Try
+            For Each code In {Nothing, "WRONG-CODE"}
+                If code Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllText(file, "<?xml version=""1.0""?><RegistrationClass><strRegistrationCode>" & code & "</strRegistrationCode></RegistrationClass>")
+                seen.AddRange(Ui.Answer(Sub()
+                                            Ui.Forms.frmMenu.Show()
+                                            Ui.Forms.frmMenu.btn全患者リストビュー.PerformClick()
+                                            Application.DoEvents()
+                                            seen.Add(Application.OpenForms.Count)
+                                        End Sub, Ui.OK))
+            Next
+        Finally
+            IO.File.Delete(file)
+            Ui.Run(Sub() Ui.Forms.frmMenu.Close())
+        End Try
+        Assert.Equal({"1", "全患者リストビューは認証が必要です", "0", "全患者リストビューは認証が必要です"}, seen)
+    End Sub
+
+    <Fact>
+    Public Sub AllPatientsListViewForecastsEveryImportedPatientBehindTheCheck()
+        Db.Ready()
+        Comment(1, 1, "要注意", "注", "Red")
+        Patient("1", "一郎", False) : Visit("1", -7, 7, "5")
+        Patient("2", "二郎", False) : Visit("2", -3, 10, "3")
+        Patient("3", "三郎") : Visit("3", -4, 7)
+        Dim bar = "", counts = "", listed = {""}
+        Dim f As seltetra.frm全患者リストビュー = Nothing
+        Try
+            Ui.Run(Sub()
+                       f = Ui.Forms.frm全患者リストビュー
+                       f.Show()
+                       Application.DoEvents()
+                       bar = Ui.Forms.frmMenu.pgb全患者リストビュー.Maximum & "/" & Ui.Forms.frmMenu.pgb全患者リストビュー.Visible
+                       counts = f.dgvカレンダー("患者数", 0).Value & "/" & f.dgvカレンダー("患者数", 3).Value & "/" & f.dgvカレンダー("患者数", 4).Value
+                       f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
+                       Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
+                       listed = Rows(f.dgv患者リスト, "剤形")
+                   End Sub)
+            Tag(f.dgv患者リスト, 0, 0)
+        Finally
+            Ui.Run(Sub()
+                       f?.Close()
+                       Application.DoEvents()
+                       Ui.Forms.frmMenu.Close()
+                   End Sub)
+        End Try
+        Assert.Equal("2/False", bar)
+        Assert.Equal("1/1/1", counts)
+        Assert.Equal({"3:内服薬"}, listed)
+        Assert.Equal("注", Db.Scalar("SELECT コメント FROM レセ全患者来局予測データ WHERE 患者番号 = '3' AND カラー = 'Red'"))
+        Assert.Null(Forecast("1"))
     End Sub
 End Class
