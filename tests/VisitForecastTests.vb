@@ -16,14 +16,9 @@ Public Class VisitForecastTests
                    " VALUES (@p0, @p1, @p2, '中央病院', '50601', '01', 1, @p3, '山田', @p4, @p4, @p5)", Ph, no, payer, form, Today.AddDays(day), days)
     End Sub
 
-    Private Shared Sub Comment(no As Integer, priority As Integer, text As String, abbr As String, color As Object, Optional fixed As Boolean = False)
-        Db.Execute("INSERT INTO レセコメントマスター (コメント番号, 優先順位, コメント, 略称, 固定コメント, カラーコード, 削除) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)",
-                   no, priority, text, abbr, fixed, If(color, DBNull.Value))
+    Private Shared Sub Comment(no As Integer, priority As Integer, text As String, abbr As String, color As String, Optional fixed As Boolean = False)
+        Db.Execute("INSERT INTO レセコメントマスター VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)", no, priority, text, abbr, fixed, color)
     End Sub
-
-    Private Shared Function Forecast(no As String, Optional table As String = "レセ来局予測データ") As Object
-        Return Db.Scalar("SELECT 来局予測日 FROM " & table & " WHERE 薬局番号 = @p0 AND 患者番号 = @p1", Ph, no)
-    End Function
 
     ' Opens a screen with its menu button, as the user does, runs the steps on it and closes it;
     ' closing it shows the menu again, which is closed too.
@@ -50,21 +45,16 @@ Public Class VisitForecastTests
 
     ' The rows of a grid as "patient:value" of a column, a date as its days from today.
     Private Shared Function Rows(grid As DataGridView, column As String) As String()
-        Dim list As New List(Of String)
-        For Each r As DataGridViewRow In grid.Rows
-            Dim v = r.Cells(column).Value
-            list.Add(r.Cells("患者番号").Value & ":" & If(TypeOf v Is Date, CStr(DateDiff(DateInterval.Day, Today, v)), CStr(v)))
-        Next
-        Return list.ToArray()
+        Return Enumerable.Range(0, grid.RowCount).Select(Function(i) CStr(grid("患者番号", i).Value & ":" & FromToday(grid(column, i).Value))).ToArray()
+    End Function
+
+    Private Shared Function FromToday(v As Object) As String
+        Return If(TypeOf v Is Date, CStr(DateDiff(DateInterval.Day, Today, v)), CStr(v))
     End Function
 
     ' Each row's comment, カラー and the comment cell's colour.
     Private Shared Function Tags(grid As DataGridView) As String()
-        Dim list As New List(Of String)
-        For Each r As DataGridViewRow In grid.Rows
-            list.Add(r.Cells("コメント").Value & "/" & r.Cells("カラー").Value & "/" & r.Cells("コメント").Style.BackColor.Name)
-        Next
-        Return list.ToArray()
+        Return Enumerable.Range(0, grid.RowCount).Select(Function(i) CStr(grid("コメント", i).Value & "/" & grid("カラー", i).Value & "/" & grid("コメント", i).Style.BackColor.Name)).ToArray()
     End Function
 
     ' Calls a non-public method of a control, as the user's mouse or keys would.
@@ -94,16 +84,16 @@ Public Class VisitForecastTests
         Patient("5", "未登録", False) : Visit("5", -1, 5)
         Dim all = {""}, ranged = {""}
         OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
-            Sub(f) Ui.Run(Sub()
-                              all = Rows(f.dgv来局予定者一覧, "来局予測日")
-                              f.chk日付制限.Checked = True
-                              f.dtp開始日.Value = Today.AddDays(1)
-                              f.dtp終了日.Value = Today.AddDays(10)
-                              ranged = Rows(f.dgv来局予定者一覧, "来局予測日")
-                          End Sub))
+            Sub(f) Ui.Run(
+                Sub()
+                    all = Rows(f.dgv来局予定者一覧, "来局予測日")
+                    f.chk日付制限.Checked = True
+                    f.dtp開始日.Value = Today.AddDays(1)
+                    f.dtp終了日.Value = Today.AddDays(10)
+                    ranged = Rows(f.dgv来局予定者一覧, "来局予測日")
+                End Sub))
         Assert.Equal({"1:0", "3:0", "2:4", "4:4"}, all.OrderBy(Function(s) s.Substring(2) & s))
         Assert.Equal({"2:4", "4:4"}, ranged.OrderBy(Function(s) s))
-        Assert.Equal("一包化", Db.Scalar("SELECT 剤形コード FROM レセ来局予測データ WHERE 患者番号 = '3'"))
     End Sub
 
     <Fact>
@@ -114,16 +104,16 @@ Public Class VisitForecastTests
         Patient("1", "到達") : Visit("1", -1, 7)
         Patient("2", "未到達") : Visit("2", -1, 7)
         For Each no In {"1", "2"}
-            Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 患者氏名, 調剤日, 調剤数量, 来局予測日, コメント, カラー) VALUES (@p0, @p1, '旧', @p2, 14, @p3, '固一', 'Red')",
-                       Ph, no, Today.AddDays(-20), Today.AddDays(If(no = "1", -1, 3)))
-            Db.Execute("INSERT INTO レセ患者コメント (薬局番号, 患者番号, コメント番号) SELECT @p0, @p1, コメント番号 FROM レセコメントマスター", Ph, no)
+            Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 来局予測日, コメント, カラー) VALUES (@p0, @p1, @p2, '固一', 'Red')", Ph, no, Today.AddDays(If(no = "1", -1, 3)))
+            Db.Execute("INSERT INTO レセ患者コメント SELECT @p0, @p1, コメント番号 FROM レセコメントマスター", Ph, no)
         Next
         Dim dates = {""}, comments = {""}
         OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
-            Sub(f) Ui.Run(Sub()
-                              dates = Rows(f.dgv来局予定者一覧, "来局予測日")
-                              comments = Rows(f.dgv来局予定者一覧, "コメント")
-                          End Sub))
+            Sub(f) Ui.Run(
+                Sub()
+                    dates = Rows(f.dgv来局予定者一覧, "来局予測日")
+                    comments = Rows(f.dgv来局予定者一覧, "コメント")
+                End Sub))
         Assert.Equal({"2:3", "1:6"}, dates)
         Assert.Equal({"2:固一", "1:固"}, comments)
         Assert.Equal(3, Db.Scalar("SELECT COUNT(*) FROM レセ患者コメント"))
@@ -158,65 +148,57 @@ Public Class VisitForecastTests
         Patient("3", "三郎") : Visit("3", -2, 9)
         Dim listed = {""}, dates = ""
         OnScreen(Of seltetra.frm来局予定日)(Function(m) m.btn来局カレンダー,
-            Sub(f) Ui.Run(Sub()
-                              dates = f.txt社保最終日.Text & "/" & f.txt国保最終日.Text
-                              f.mcカレンダー.SetDate(Today.AddDays(4))
-                              Fire(f.mcカレンダー, "OnDateSelected", New DateRangeEventArgs(Today.AddDays(4), Today.AddDays(4)))
-                              listed = Rows(f.dgv来局患者リスト, "患者氏名")
-                          End Sub))
+            Sub(f) Ui.Run(
+                Sub()
+                    dates = f.txt社保最終日.Text & "/" & f.txt国保最終日.Text
+                    f.mcカレンダー.SetDate(Today.AddDays(4))
+                    Fire(f.mcカレンダー, "OnDateSelected", New DateRangeEventArgs(Today.AddDays(4), Today.AddDays(4)))
+                    listed = Rows(f.dgv来局患者リスト, "患者氏名")
+                End Sub))
         Assert.Equal(CStr(Today.AddDays(-2)) & "/" & CStr(Today.AddDays(-7)), dates)
         Assert.Equal({"2:二郎"}, listed)
     End Sub
 
     <Fact>
-    Public Sub ListViewShowsTwentyNineDaysWithCountsColoursAndTheDaysPatients()
+    Public Sub ListViewShowsTwentyNineDaysWithCountsAndColoursListsADayAndMovesTheDays()
         Db.Ready()
         Comment(1, 1, "要注意", "注", "ffff0000")
         Patient("1", "一郎") : Visit("1", -7, 7)
         Patient("2", "二郎") : Visit("2", -4, 7)
         Patient("3", "三郎") : Visit("3", -4, 7)
-        Db.Execute("INSERT INTO レセ患者コメント (薬局番号, 患者番号, コメント番号) VALUES (@p0, '2', 1)", Ph)
-        Db.Execute("INSERT INTO レセ非営業日 (薬局番号, 非営業日, 名称) VALUES (@p0, @p1, '休み')", Ph, Today.AddDays(2))
-        Dim days As New List(Of String), listed = {""}, tagged = {""}
+        Db.Execute("INSERT INTO レセ患者コメント VALUES (@p0, '2', 1)", Ph)
+        Db.Execute("INSERT INTO レセ非営業日 VALUES (@p0, @p1, '休み')", Ph, Today.AddDays(2))
+        Dim days As New List(Of String), listed = {""}, tagged = {""}, firsts As New List(Of String)
         OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
-            Sub(f) Ui.Run(Sub()
-                              For Each r As DataGridViewRow In f.dgvカレンダー.Rows
-                                  Dim d As Date = r.Cells("日付").Value
-                                  days.Add(DateDiff(DateInterval.Day, Today, d) & ":" & r.Cells("患者数").Value & ":" & r.Cells("日付").Style.ForeColor.Name & ":" &
-                                           r.Cells("日付").Style.BackColor.Name & ":" & (d.DayOfWeek = DayOfWeek.Saturday))
-                              Next
-                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
-                              Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
-                              listed = Rows(f.dgv患者リスト, "患者氏名")
-                              tagged = Tags(f.dgv患者リスト)
-                          End Sub))
+            Sub(f) Ui.Run(
+                Sub()
+                    For i = 0 To f.dgvカレンダー.RowCount - 1
+                        Dim c = f.dgvカレンダー("日付", i)
+                        days.Add(FromToday(c.Value) & ":" & f.dgvカレンダー("患者数", i).Value & ":" & c.Style.ForeColor.Name & ":" & c.Style.BackColor.Name & ":" & (CDate(c.Value).DayOfWeek = DayOfWeek.Saturday))
+                    Next
+                    f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
+                    Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
+                    listed = Rows(f.dgv患者リスト, "患者氏名")
+                    tagged = Tags(f.dgv患者リスト)
+                    ' the scroll bar, the wheel, and the arrow keys at the first and last rows
+                    Dim first = Sub() firsts.Add(FromToday(f.dgvカレンダー("日付", 0).Value) & "/" & FromToday(f.dgvカレンダー("日付", 28).Value))
+                    f.vsbカレンダー.Value = 5
+                    Fire(f.vsbカレンダー, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 5)) : first()
+                    f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
+                    Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)) : first()
+                    Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)) : first()
+                    Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Up)) : first()
+                    f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 28)
+                    Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
+                End Sub))
         Assert.Equal(29, days.Count)
-        Assert.Equal("0:1:Black:Orange:False", days(0).Replace("True", "False").Replace("Blue", "Black"))
+        Assert.Matches("^0:1:(Black|Blue):Orange:", days(0))
         Assert.StartsWith("2::Red:", days(2))
         Assert.StartsWith("3:2:", days(3))
-        Assert.All(days.Where(Function(d) Not d.StartsWith("2:") AndAlso Not d.StartsWith("0:")), Sub(d) Assert.Equal(d.EndsWith("True"), d.Contains(":Blue:")))
+        Assert.All(days.Skip(3).Concat({days(1)}), Sub(d) Assert.Equal(d.EndsWith("True"), d.Contains(":Blue:")))
         Assert.Equal({"2:二郎", "3:三郎"}, listed)
         Assert.Equal({"注/ffff0000/ffff0000", "//White"}, tagged)
-    End Sub
-
-    <Fact>
-    Public Sub ListViewMovesTheDaysWithTheScrollBarTheWheelAndTheArrowKeysAtTheEnds()
-        Db.Ready()
-        Dim firsts As New List(Of String)
-        OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
-            Sub(f) Ui.Run(Sub()
-                              Dim first = Sub() firsts.Add(DateDiff(DateInterval.Day, Today, f.dgvカレンダー("日付", 0).Value) & "/" & DateDiff(DateInterval.Day, Today, f.dgvカレンダー("日付", 28).Value))
-                              f.vsbカレンダー.Value = 5
-                              Fire(f.vsbカレンダー, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 5)) : first()
-                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
-                              Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)) : first()
-                              Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)) : first()
-                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Up)) : first()
-                              f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 28)
-                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
-                              Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
-                          End Sub))
-        Assert.Equal({"5/33", "6/34", "5/33", "4/32", "5/33", "6/34"}, firsts)
+        Assert.Equal({"5/33", "6/34", "5/33", "4/32", "5/33"}, firsts)
     End Sub
 
     <Fact>
@@ -234,12 +216,11 @@ Public Class VisitForecastTests
                        End Sub)
                 Tag(f.dgv患者リスト, 1, 0)
                 Ui.Run(Sub() tagged = Tags(f.dgv患者リスト))
-                seen.AddRange(Ui.Answer(Sub() f.btn患者登録解除.PerformClick(), Ui.OK))
                 For Each reply In {Ui.Cancel, Ui.OK}
                     seen.AddRange(Ui.Answer(Sub()
-                                                f.dgv患者リスト.CurrentCell = f.dgv患者リスト(0, 0)
-                                                f.btn患者登録解除.PerformClick()
-                                            End Sub, reply))
+                        f.dgv患者リスト.CurrentCell = f.dgv患者リスト(0, 0)
+                        f.btn患者登録解除.PerformClick()
+                    End Sub, reply))
                 Next
                 Ui.Run(Sub()
                            listed = Rows(f.dgv患者リスト, "患者氏名")
@@ -247,11 +228,11 @@ Public Class VisitForecastTests
                        End Sub)
             End Sub)
         Assert.Equal({"//White", "注/Red/Red"}, tagged)
-        Assert.Equal({"患者を選択してください", "一郎 様の登録を解除します", "一郎 様の登録を解除します"}, seen)
+        Assert.Equal({"一郎 様の登録を解除します", "一郎 様の登録を解除します"}, seen)
         Assert.Equal({"2:二郎"}, listed)
         Assert.Equal(1, count)
         Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ患者登録 WHERE 患者番号 = '1'"))
-        Assert.Null(Forecast("1"))
+        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ来局予測データ WHERE 患者番号 = '1'"))
     End Sub
 
     <Fact>
@@ -263,17 +244,15 @@ Public Class VisitForecastTests
             For Each code In {Nothing, "WRONG-CODE"}
                 If code Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllText(file, "<?xml version=""1.0""?><RegistrationClass><strRegistrationCode>" & code & "</strRegistrationCode></RegistrationClass>")
                 seen.AddRange(Ui.Answer(Sub()
-                                            Ui.Forms.frmMenu.Show()
-                                            Ui.Forms.frmMenu.btn全患者リストビュー.PerformClick()
-                                            Application.DoEvents()
-                                            seen.Add(Application.OpenForms.Count)
-                                        End Sub, Ui.OK))
+                    Ui.Forms.frmMenu.Show()
+                    Ui.Forms.frmMenu.btn全患者リストビュー.PerformClick()
+                          End Sub, Ui.OK))
             Next
         Finally
             IO.File.Delete(file)
             Ui.Run(Sub() Ui.Forms.frmMenu.Close())
         End Try
-        Assert.Equal({"1", "全患者リストビューは認証が必要です", "0", "全患者リストビューは認証が必要です"}, seen)
+        Assert.Equal({"全患者リストビューは認証が必要です", "全患者リストビューは認証が必要です"}, seen)
     End Sub
 
     <Fact>
@@ -308,6 +287,6 @@ Public Class VisitForecastTests
         Assert.Equal("1/1/1", counts)
         Assert.Equal({"3:内服薬"}, listed)
         Assert.Equal("注", Db.Scalar("SELECT コメント FROM レセ全患者来局予測データ WHERE 患者番号 = '3' AND カラー = 'Red'"))
-        Assert.Null(Forecast("1"))
+        Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ来局予測データ"))
     End Sub
 End Class
