@@ -41,14 +41,14 @@ Public Class CommentMasterTests
                                 Edit(grid, "優先順位", 0, "2")
                                 f.btn再表示.PerformClick()
                                 comments = Column(grid, "コメント")
-                                NonBusinessDayTests.ClickCell(grid, 7, 0)
+                                Ui.ClickCell(grid, 7, 0)
                                 f.btn再表示.PerformClick()
                                 back = grid("カラーコード", 0).Style.BackColor
-                                NonBusinessDayTests.ClickCell(grid, 0, 0)
-                                NonBusinessDayTests.ClickCell(grid, 0, 0)
+                                Ui.ClickCell(grid, 0, 0)
+                                Ui.ClickCell(grid, 0, 0)
                                 f.chk削除表示.Checked = True
                                 deleted = Column(grid, "コメント")
-                                NonBusinessDayTests.ClickCell(grid, 0, 0)
+                                Ui.ClickCell(grid, 0, 0)
                             End Sub, PickColour, Ui.Cancel, Ui.OK, Ui.OK, Ui.OK)
         Assert.Equal({"2", "1"}, numbers)
         Assert.Equal({"在宅", "既存"}, comments)

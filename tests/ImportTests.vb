@@ -61,10 +61,7 @@ Public Class ImportTests
 
     ' A click on the 削除 button of a row of the menu's grid.
     Private Shared Function Delete(menu As seltetra.frmMenu, row As Integer, ParamArray answers() As Action(Of Form)) As List(Of String)
-        Return Ui.Answer(Sub()
-                             menu.dgvレセデータ.CurrentCell = menu.dgvレセデータ(0, row)
-                             GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(menu.dgvレセデータ, {New DataGridViewCellEventArgs(0, row)})
-                         End Sub, answers)
+        Return Ui.Answer(Sub() Ui.ClickCell(menu.dgvレセデータ, 0, row), answers)
     End Function
 
     <Fact>

@@ -74,8 +74,8 @@ Public Class NonBusinessDayTests
         Dim seen = WithForm({"1234567"},
                             Sub(f)
                                 thisYear = Shown(f)
-                                ClickCell(f.dgv非営業日, 0, 1)
-                                ClickCell(f.dgv非営業日, 0, 1)
+                                Ui.ClickCell(f.dgv非営業日, 0, 1)
+                                Ui.ClickCell(f.dgv非営業日, 0, 1)
                                 afterDelete = Shown(f)
                                 f.cmb対象年.SelectedIndex = 1
                                 nextYear = Shown(f)
@@ -108,11 +108,5 @@ Public Class NonBusinessDayTests
                         End Sub, Ui.OK, Ui.OK, Ui.OK, Ui.OK, Ui.OK)
         Assert.Equal({"frm非営業日設定", "曜日か日付にチェックを入れてください", "月の値が正しくありません", "月の値が正しくありません", "日の値が正しくありません", "日の値が正しくありません"}, seen)
         Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ非営業日"))
-    End Sub
-
-    ' A click on a grid cell, as the mouse gives it.
-    Friend Shared Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
-        grid.CurrentCell = grid(column, row)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(column, row)})
     End Sub
 End Class

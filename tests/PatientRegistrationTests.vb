@@ -43,8 +43,7 @@ Public Class PatientRegistrationTests
     Private Shared Sub ClickDelete(form As seltetra.frm患者登録, number As String)
         Dim grid = form.dgv登録患者
         Dim row = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("患者番号").Value) = number).Index
-        grid.CurrentCell = grid(0, row)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(0, row)})
+        Ui.ClickCell(grid, 0, row)
     End Sub
 
     Private Shared Function Registered() As Integer
@@ -64,7 +63,7 @@ Public Class PatientRegistrationTests
                               found.Add(Search(form, ""))
                               Register(form, "1203", "高橋")
                               label = form.lbl登録患者数.Text
-                              form.cmb登録者.GetType().GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.cmb登録者, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                              Ui.Fire(form.cmb登録者, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                               names = form.cmb登録者.Items.Cast(Of Object).Select(Function(i) form.cmb登録者.GetItemText(i)).OrderBy(Function(s) s).ToArray()
                               ClickDelete(form, "0099")
                               ClickDelete(form, "0099")

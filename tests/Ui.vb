@@ -105,6 +105,17 @@ Public Module Ui
                                                    End Sub}.Concat(answers).ToArray())
     End Function
 
+    ' Calls a control's non-public event raiser, as the user's mouse or keys would.
+    Public Sub Fire(control As Object, name As String, arg As Object)
+        control.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {arg.GetType()}, Nothing).Invoke(control, {arg})
+    End Sub
+
+    ' A click on a grid cell, as the mouse gives it.
+    Public Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
+        grid.CurrentCell = grid(column, row)
+        Fire(grid, "OnCellClick", New DataGridViewCellEventArgs(column, row))
+    End Sub
+
     ' Answers of a message box.
     Public ReadOnly OK As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.OK
     Public ReadOnly Cancel As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.Cancel

@@ -57,18 +57,14 @@ Public Class VisitForecastTests
         Return Enumerable.Range(0, grid.RowCount).Select(Function(i) CStr(grid("コメント", i).Value & "/" & grid("カラー", i).Value & "/" & grid("コメント", i).Style.BackColor.Name)).ToArray()
     End Function
 
-    ' Calls a non-public method of a control, as the user's mouse or keys would.
-    Private Shared Sub Fire(control As Object, name As String, arg As Object)
-        control.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {arg.GetType()}, Nothing).Invoke(control, {arg})
-    End Sub
 
     ' Right-clicks a row of a grid and picks an item of the menu it brings.
     Private Shared Function Tag(grid As DataGridView, row As Integer, item As Integer, ParamArray answers() As Action(Of Form)) As List(Of String)
         Return Ui.Answer(Sub()
                              Dim needed As New DataGridViewCellContextMenuStripNeededEventArgs(0, row)
-                             Fire(grid, "OnCellContextMenuStripNeeded", needed)
-                             Fire(needed.ContextMenuStrip, "SetSourceControl", grid)
-                             Fire(needed.ContextMenuStrip, "OnItemClicked", New ToolStripItemClickedEventArgs(needed.ContextMenuStrip.Items(item)))
+                             Ui.Fire(grid, "OnCellContextMenuStripNeeded", needed)
+                             Ui.Fire(needed.ContextMenuStrip, "SetSourceControl", grid)
+                             Ui.Fire(needed.ContextMenuStrip, "OnItemClicked", New ToolStripItemClickedEventArgs(needed.ContextMenuStrip.Items(item)))
                              needed.ContextMenuStrip.Close()
                              Application.DoEvents()
                          End Sub, answers)
@@ -152,7 +148,7 @@ Public Class VisitForecastTests
                 Sub()
                     dates = f.txt社保最終日.Text & "/" & f.txt国保最終日.Text
                     f.mcカレンダー.SetDate(Today.AddDays(4))
-                    Fire(f.mcカレンダー, "OnDateSelected", New DateRangeEventArgs(Today.AddDays(4), Today.AddDays(4)))
+                    Ui.Fire(f.mcカレンダー, "OnDateSelected", New DateRangeEventArgs(Today.AddDays(4), Today.AddDays(4)))
                     listed = Rows(f.dgv来局患者リスト, "患者氏名")
                 End Sub))
         Assert.Equal(CStr(Today.AddDays(-2)) & "/" & CStr(Today.AddDays(-7)), dates)
@@ -177,19 +173,19 @@ Public Class VisitForecastTests
                         days.Add(FromToday(c.Value) & ":" & f.dgvカレンダー("患者数", i).Value & ":" & c.Style.ForeColor.Name & ":" & c.Style.BackColor.Name & ":" & (CDate(c.Value).DayOfWeek = DayOfWeek.Saturday))
                     Next
                     f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
-                    Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
+                    Ui.Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
                     listed = Rows(f.dgv患者リスト, "患者氏名")
                     tagged = Tags(f.dgv患者リスト)
                     ' the scroll bar, the wheel, and the arrow keys at the first and last rows
                     Dim first = Sub() firsts.Add(FromToday(f.dgvカレンダー("日付", 0).Value) & "/" & FromToday(f.dgvカレンダー("日付", 28).Value))
                     f.vsbカレンダー.Value = 5
-                    Fire(f.vsbカレンダー, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 5)) : first()
+                    Ui.Fire(f.vsbカレンダー, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 5)) : first()
                     f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
-                    Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)) : first()
-                    Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)) : first()
-                    Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Up)) : first()
+                    Ui.Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)) : first()
+                    Ui.Fire(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)) : first()
+                    Ui.Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Up)) : first()
                     f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 28)
-                    Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
+                    Ui.Fire(f.dgvカレンダー, "OnKeyDown", New KeyEventArgs(Keys.Down)) : first()
                 End Sub))
         Assert.Equal(29, days.Count)
         Assert.Matches("^0:1:(Black|Blue):Orange:", days(0))
@@ -212,7 +208,7 @@ Public Class VisitForecastTests
             Sub(f)
                 Ui.Run(Sub()
                            f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 0)
-                           Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+                           Ui.Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
                        End Sub)
                 Tag(f.dgv患者リスト, 1, 0)
                 Ui.Run(Sub() tagged = Tags(f.dgv患者リスト))
@@ -272,7 +268,7 @@ Public Class VisitForecastTests
                        bar = Ui.Forms.frmMenu.pgb全患者リストビュー.Maximum & "/" & Ui.Forms.frmMenu.pgb全患者リストビュー.Visible
                        counts = f.dgvカレンダー("患者数", 0).Value & "/" & f.dgvカレンダー("患者数", 3).Value & "/" & f.dgvカレンダー("患者数", 4).Value
                        f.dgvカレンダー.CurrentCell = f.dgvカレンダー(0, 3)
-                       Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
+                       Ui.Fire(f.dgvカレンダー, "OnCellClick", New DataGridViewCellEventArgs(0, 3))
                        listed = Rows(f.dgv患者リスト, "剤形")
                    End Sub)
             Tag(f.dgv患者リスト, 0, 0)
