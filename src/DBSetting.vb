@@ -93,6 +93,9 @@ Public Class DBSetting
                 ' branch.
                 cmd_new_create.ExecuteNonQuery()
                 con.Close()
+                ' The failed open of RDB above leaves its connection string blocked in the
+                ' client's pool for a few seconds; clear the pools so the new RDB opens at once.
+                SqlConnection.ClearAllPools()
             Catch ex2 As Exception
                 MsgBox("データベースの作成に失敗しました。" & vbCrLf & vbCrLf & _
                         "SQLServerExpressがインストールされているかどうか確認してください。" & vbCrLf & vbCrLf & _

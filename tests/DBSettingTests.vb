@@ -24,8 +24,14 @@ Public Class DBSettingTests
 
     <Fact>
     Public Sub StartWithoutTheSettingsFileOpensTheDatabaseDialogFirst()
-        Db.Ready()
+        ' No RDB yet either: the dialog makes it, and the menu reads it as soon as its message is
+        ' answered.
         File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
+        Directory.CreateDirectory(Path.Combine(Ui.Folder, "db"))
+        Data.SqlClient.SqlConnection.ClearAllPools()
+        For Each f In Directory.GetFiles(Path.Combine(Ui.Folder, "db"), "RDB*")
+            File.Delete(f)
+        Next
         Dim kokuho = "", shaho = ""
         Dim closed = False
         Dim seen = Ui.Answer(Sub()
@@ -43,7 +49,7 @@ Public Class DBSettingTests
                                  dialog.btn設定.PerformClick()
                              End Sub,
                              Ui.OK)
-        Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, seen)
+        Assert.Equal({"DBSetting", "データベースを作成・追加しました"}, seen)
         Assert.Equal("NoData", kokuho)
         Assert.Equal("NoData", shaho)
         Assert.True(closed)
