@@ -1,14 +1,19 @@
 <Collection("db")>
 Public Class DBSettingTests
 
-    <Fact>
-    Public Sub SetupCreatesTheDatabaseAndTablesOnceAndSaysSo()
+    ' A first start: no settings file, no RDB, and no pooled connection to the old one.
+    Private Sub RemoveTheSettingsFileAndRDB()
         File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
         Directory.CreateDirectory(Path.Combine(Ui.Folder, "db"))
         Data.SqlClient.SqlConnection.ClearAllPools()
         For Each f In Directory.GetFiles(Path.Combine(Ui.Folder, "db"), "RDB*")
             File.Delete(f)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SetupCreatesTheDatabaseAndTablesOnceAndSaysSo()
+        RemoveTheSettingsFileAndRDB()
         Assert.Equal({"DBSetting", "データベースを作成・追加しました"}, Db.Setup())
         Assert.Contains("<strDBLocation>" & Db.Location & "</strDBLocation>", File.ReadAllText(Path.Combine(Ui.Folder, "C:\DBSetting.xml")))
         For Each table In Db.Tables
@@ -26,12 +31,7 @@ Public Class DBSettingTests
     Public Sub StartWithoutTheSettingsFileOpensTheDatabaseDialogFirst()
         ' No RDB yet either: the dialog makes it, and the menu reads it as soon as its message is
         ' answered.
-        File.Delete(Path.Combine(Ui.Folder, "C:\DBSetting.xml"))
-        Directory.CreateDirectory(Path.Combine(Ui.Folder, "db"))
-        Data.SqlClient.SqlConnection.ClearAllPools()
-        For Each f In Directory.GetFiles(Path.Combine(Ui.Folder, "db"), "RDB*")
-            File.Delete(f)
-        Next
+        RemoveTheSettingsFileAndRDB()
         Dim kokuho = "", shaho = ""
         Dim closed = False
         Dim seen = Ui.Answer(Sub()
