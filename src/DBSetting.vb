@@ -14,11 +14,11 @@ Public Class DBSetting
             Dim xmlSerial As XmlSerializer = New XmlSerializer(GetType(DBLocationClass))
             ' FileMode.Open needs an existing file, which the File.Exists check above guarantees
             ' at this point.
-            Dim fs = New FileStream("C:\DBSetting.xml", FileMode.Open)
-            Dim DBloca = CType(xmlSerial.Deserialize(fs), DBLocationClass)
-            txtXMLDirectory.Text = "C:\DBSetting.xml"
-            txtDBLocation.Text = DBloca.strDBLocation
-            fs.Close()
+            Using fs = New FileStream("C:\DBSetting.xml", FileMode.Open)
+                Dim DBloca = CType(xmlSerial.Deserialize(fs), DBLocationClass)
+                txtXMLDirectory.Text = "C:\DBSetting.xml"
+                txtDBLocation.Text = DBloca.strDBLocation
+            End Using
         Else
             '・DBSetting.xmlファイルが存在しない場合
 
@@ -69,8 +69,8 @@ Public Class DBSetting
         'コネクション作成
         con = New SqlConnection
 
-        ' The Data Source comes from xmlRead.XMLDirectory after this read, not from the text box.
-        Call xmlRead.XmlReader("C:\DBSetting.xml")
+        ' The Data Source comes from xmlRead.XMLDirectory, read back from the file just written.
+        Call xmlRead.XmlReader(txtXMLDirectory.Text)
 
         '最初はRDBに繋いで、失敗したらmasterに繋いで、RDBを作る
         con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
@@ -81,7 +81,7 @@ Public Class DBSetting
             con.Open()
         Catch ex As Exception
             '・RDBデータベースに繋げられなかった時:master繋ぎ
-            Call xmlRead.XmlReader("C:\DBSetting.xml")
+            Call xmlRead.XmlReader(txtXMLDirectory.Text)
             con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=master;Integrated Security=true"
 
             'RDBデータベースの作成
@@ -113,7 +113,7 @@ Public Class DBSetting
 
         'マスターから、
         'RDBを使用出来るか？
-        Call xmlRead.XmlReader("C:\DBSetting.xml")
+        Call xmlRead.XmlReader(txtXMLDirectory.Text)
         con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true;User ID=Administrator;Password=" & txtPassWord.Text
 
         Try

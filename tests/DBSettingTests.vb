@@ -56,6 +56,19 @@ Public Class DBSettingTests
     End Sub
 
     <Fact>
+    Public Sub TheSettingsFileChosenInTheDialogIsTheOneItReads()
+        Db.Ready()
+        ' The default file still names a server that is not there.
+        Db.WriteSetting("127.0.0.1,1")
+        Try
+            Assert.Equal({"DBSetting", "追加するデータベースはありませんでした"}, Db.Setup(settings:="C:\other.xml"))
+            Assert.Contains("<strDBLocation>" & Db.Location & "</strDBLocation>", File.ReadAllText(Path.Combine(Ui.Folder, "C:\other.xml")))
+        Finally
+            Db.WriteSetting(Db.Location)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyFieldIsRefused()
         Dim seen = Db.Setup("")
         Assert.Equal({"DBSetting", "データを入力してください"}, seen)

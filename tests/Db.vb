@@ -34,11 +34,13 @@ Public Module Db
             "<?xml version=""1.0""?><DBLocationClass><strDBLocation>" & location & "</strDBLocation></DBLocationClass>")
     End Sub
 
-    ' The database setup through the menu's own dialog, on this run's server; returns its messages.
-    Public Function Setup(Optional location As String = Nothing) As List(Of String)
+    ' The database setup through the menu's own dialog, on this run's server (and in a settings file
+    ' of another name, where given); returns its messages.
+    Public Function Setup(Optional location As String = Nothing, Optional settings As String = Nothing) As List(Of String)
         Dim seen = Ui.Answer(Sub() Ui.Forms.frmMenu.データベース設定dToolStripMenuItem.PerformClick(),
                              Sub(f)
                                  Dim dialog = DirectCast(f, seltetra.DBSetting)
+                                 If settings IsNot Nothing Then dialog.txtXMLDirectory.Text = settings
                                  dialog.txtDBLocation.Text = If(location, Db.Location)
                                  dialog.btn設定.PerformClick()
                                  If dialog.Visible Then dialog.Close()
