@@ -208,7 +208,7 @@ Public Class frm全患者リストビュー
         dgv患者リスト.DataSource = dataSet.Tables("登録済患者")
 
         For ix = 0 To dgv患者リスト.Rows.Count - 1
-            If Not dgv患者リスト("カラー", ix).Value = Nothing Then
+            If Not IsDBNull(dgv患者リスト("カラー", ix).Value) AndAlso Not dgv患者リスト("カラー", ix).Value = Nothing Then
                 ' カラー holds either an 8-digit ARGB hex string starting with "ff" (opaque) or a
                 ' colour name. For example, "ffff0000" parses to -65536, which is opaque red.
                 If dgv患者リスト("カラー", ix).Value.substring(0, 2) = "ff" Then
@@ -379,7 +379,7 @@ Public Class frm全患者リストビュー
             Dim flag As Boolean = False
             For ii = 0 To datable.Rows.Count - 1
                 r = datable.Rows(ii)
-                If Not IsDBNull("略称") Then
+                If Not IsDBNull(r("略称")) Then
                     xmlRead.strComment = xmlRead.strComment & r("略称")
                 End If
                 ' 略称 values are joined in 優先順位 order. The first non-null カラーコード in that order

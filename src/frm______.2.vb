@@ -192,7 +192,7 @@ Public Class frmリストビュー
             ' A non-empty カラー value starting with "ff" is read as hex ARGB. For example,
             ' "ffff0000" gives Convert.ToInt32 = -65536, which is opaque red. Any other value is
             ' looked up as a known colour name.
-            If Not dgv患者リスト.Item("カラー", i).Value = Nothing Then
+            If Not IsDBNull(dgv患者リスト.Item("カラー", i).Value) AndAlso Not dgv患者リスト.Item("カラー", i).Value = Nothing Then
                 If dgv患者リスト.Item("カラー", i).Value.substring(0, 2) = "ff" Then
                     dgv患者リスト.Item("コメント", i).Style.BackColor = Color.FromArgb(Convert.ToInt32(CStr(dgv患者リスト.Item("カラー", i).Value), 16))
                 Else
@@ -353,7 +353,7 @@ Public Class frmリストビュー
                 flagColor = False
                 For i = 0 To dt.Rows.Count - 1
                     dr = dt.Rows(i)
-                    If Not IsDBNull("略称") Then
+                    If Not IsDBNull(dr("略称")) Then
                         xmlRead.strComment = xmlRead.strComment & dr("略称")
                     End If
                     If Not IsDBNull(dr("カラーコード")) And Not flagColor Then

@@ -52,7 +52,7 @@ Public Class frm来局予定一覧
         da.Fill(ds, "登録済患者")
         Me.dgv来局予定者一覧.DataSource = ds.Tables("登録済患者")
         For i = 0 To dgv来局予定者一覧.Rows.Count - 1
-            If Not dgv来局予定者一覧("カラー", i).Value = Nothing Then
+            If Not IsDBNull(dgv来局予定者一覧("カラー", i).Value) AndAlso Not dgv来局予定者一覧("カラー", i).Value = Nothing Then
                 ' カラー holds either an 8-digit ARGB hex string beginning with "ff" or a colour
                 ' name. Parsing in base 16 lets the top bit set the sign, so "ffff0000" becomes
                 ' -65536, an opaque red.
@@ -343,7 +343,7 @@ Public Class frm来局予定一覧
         For int = 0 To dt.Rows.Count - 1
             dr = dt.Rows(int)
             'コメント番号の値を付加
-            If Not IsDBNull("略称") Then
+            If Not IsDBNull(dr("略称")) Then
                 xmlRead.strComment = xmlRead.strComment & dr("略称")
             End If
 

@@ -99,19 +99,22 @@ Public Class VisitForecastTests
         Comment(2, 2, "一時", "一", "Blue")
         Patient("1", "到達") : Visit("1", -1, 7)
         Patient("2", "未到達") : Visit("2", -1, 7)
+        ' 2's kept forecast has no colour.
         For Each no In {"1", "2"}
-            Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 来局予測日, コメント, カラー) VALUES (@p0, @p1, @p2, '固一', 'Red')", Ph, no, Today.AddDays(If(no = "1", -1, 3)))
+            Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 来局予測日, コメント, カラー) VALUES (@p0, @p1, @p2, '固一', @p3)", Ph, no, Today.AddDays(If(no = "1", -1, 3)), If(no = "1", "Red", CObj(DBNull.Value)))
             Db.Execute("INSERT INTO レセ患者コメント SELECT @p0, @p1, コメント番号 FROM レセコメントマスター", Ph, no)
         Next
-        Dim dates = {""}, comments = {""}
+        Dim dates = {""}, comments = {""}, tagged = {""}
         OnScreen(Of seltetra.frm来局予定一覧)(Function(m) m.btn来局予定一覧,
             Sub(f) Ui.Run(
                 Sub()
                     dates = Rows(f.dgv来局予定者一覧, "来局予測日")
                     comments = Rows(f.dgv来局予定者一覧, "コメント")
+                    tagged = Tags(f.dgv来局予定者一覧)
                 End Sub))
         Assert.Equal({"2:3", "1:6"}, dates)
         Assert.Equal({"2:固一", "1:固"}, comments)
+        Assert.Equal({"固一//White", "固/Red/Red"}, tagged)
         Assert.Equal(3, Db.Scalar("SELECT COUNT(*) FROM レセ患者コメント"))
     End Sub
 
@@ -164,6 +167,8 @@ Public Class VisitForecastTests
         Patient("3", "三郎") : Visit("3", -4, 7)
         Db.Execute("INSERT INTO レセ患者コメント VALUES (@p0, '2', 1)", Ph)
         Db.Execute("INSERT INTO レセ非営業日 VALUES (@p0, @p1, '休み')", Ph, Today.AddDays(2))
+        ' A kept forecast with no comment or colour.
+        Db.Execute("INSERT INTO レセ来局予測データ (薬局番号, 患者番号, 患者氏名, 来局予測日) VALUES (@p0, '4', '四郎', @p1)", Ph, Today.AddDays(3))
         Dim days As New List(Of String), listed = {""}, tagged = {""}, firsts As New List(Of String)
         OnScreen(Of seltetra.frmリストビュー)(Function(m) m.btnリストビュー,
             Sub(f) Ui.Run(
@@ -190,10 +195,10 @@ Public Class VisitForecastTests
         Assert.Equal(29, days.Count)
         Assert.Matches("^0:1:(Black|Blue):Orange:", days(0))
         Assert.StartsWith("2::Red:", days(2))
-        Assert.StartsWith("3:2:", days(3))
+        Assert.StartsWith("3:3:", days(3))
         Assert.All(days.Skip(3).Concat({days(1)}), Sub(d) Assert.Equal(d.EndsWith("True"), d.Contains(":Blue:")))
-        Assert.Equal({"2:二郎", "3:三郎"}, listed)
-        Assert.Equal({"注/ffff0000/ffff0000", "//White"}, tagged)
+        Assert.Equal({"2:二郎", "3:三郎", "4:四郎"}, listed.OrderBy(Function(s) s))
+        Assert.Equal({"//White", "//White", "注/ffff0000/ffff0000"}, tagged.OrderBy(Function(s) s))
         Assert.Equal({"5/33", "6/34", "5/33", "4/32", "5/33"}, firsts)
     End Sub
 
