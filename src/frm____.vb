@@ -259,7 +259,10 @@ Public Class frm患者登録
     End Sub
 
     Private Sub cmb登録者_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmb登録者.MouseDown
+        ' Rebinding selects the first name, so what was typed (or left blank) is put back.
+        Dim str登録者 As String = cmb登録者.Text
         Call 登録者コンボ設定()
+        cmb登録者.Text = str登録者
     End Sub
 
     Private Sub dgv登録患者_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv登録患者.CellClick

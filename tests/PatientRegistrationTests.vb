@@ -36,6 +36,8 @@ Public Class PatientRegistrationTests
         Search(form, number)
         form.dgv検索患者.CurrentCell = form.dgv検索患者.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("患者番号2").Value) = number).Cells("患者番号2")
         If registrant IsNot Nothing Then form.cmb登録者.Text = registrant
+        ' A click on the box after typing keeps what was typed, or left blank.
+        Ui.Fire(form.cmb登録者, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
         form.btn登録.PerformClick()
     End Sub
 
