@@ -85,7 +85,7 @@ Public Class frm非営業日設定
             End If
             If chk日付.Checked = True Then
                 Dim 確認日 As Date
-                If Date.TryParse(DateSerial(cmb対象年.Text, txt月.Text, txt日.Text), 確認日) = False Then
+                If Date.TryParse(cmb対象年.Text & "/" & txt月.Text & "/" & txt日.Text, 確認日) = False Then
                     MsgBox("日付が正しい値ではありません")
                     Exit Sub
                 End If

@@ -105,8 +105,9 @@ Public Class NonBusinessDayTests
                             AddDate(f, "0", "1", "")
                             AddDate(f, "1", "32", "")
                             AddDate(f, "1", "0", "")
-                        End Sub, Ui.OK, Ui.OK, Ui.OK, Ui.OK, Ui.OK)
-        Assert.Equal({"frm非営業日設定", "曜日か日付にチェックを入れてください", "月の値が正しくありません", "月の値が正しくありません", "日の値が正しくありません", "日の値が正しくありません"}, seen)
+                            AddDate(f, "4", "31", "")
+                        End Sub, Ui.OK, Ui.OK, Ui.OK, Ui.OK, Ui.OK, Ui.OK)
+        Assert.Equal({"frm非営業日設定", "曜日か日付にチェックを入れてください", "月の値が正しくありません", "月の値が正しくありません", "日の値が正しくありません", "日の値が正しくありません", "日付が正しい値ではありません"}, seen)
         Assert.Equal(0, Db.Scalar("SELECT COUNT(*) FROM レセ非営業日"))
     End Sub
 End Class
