@@ -103,9 +103,9 @@ Public Class frmコメント編集
         sqlCmdBuilder = New SqlCommandBuilder(Da)
         Dim CommentTable As DataTable = BigDs.Tables("コメント")
 
-        ' Counts all rows, deleted ones too, so with five rows the new comment gets number 6. An
-        ' empty table keeps the initial 1.
-        If CommentTable.Rows.Count > 0 Then newComment_id = CommentTable.Rows.Count + 1
+        ' Takes the highest number of all rows, deleted ones too, plus one, so numbers 1, 2 and 5
+        ' give 6. An empty table keeps the initial 1.
+        If CommentTable.Rows.Count > 0 Then newComment_id = CommentTable.Compute("MAX(コメント番号)", "") + 1
         NewRow = CommentTable.NewRow()
 
         NewRow("コメント番号") = newComment_id
@@ -168,6 +168,7 @@ Public Class frmコメント編集
             ' are still saved.
             If IsNumeric(Me.dgvコメント編集("優先順位", Me.dgvコメント編集.CurrentCell.RowIndex).Value) Then
                 dsRow("優先順位") = Me.dgvコメント編集("優先順位", Me.dgvコメント編集.CurrentCell.RowIndex).Value
+                Me.dgvコメント編集("優先順位", Me.dgvコメント編集.CurrentCell.RowIndex).ErrorText = ""
             Else
                 Me.dgvコメント編集("優先順位", Me.dgvコメント編集.CurrentCell.RowIndex).ErrorText = "セルの値は半角数値のみです。"
             End If

@@ -31,7 +31,8 @@ Public Class CommentMasterTests
     <Fact>
     Public Sub ACommentIsAddedEditedColouredDeletedAndRestored()
         Db.Ready()
-        Db.Execute("INSERT INTO レセコメントマスター (コメント番号, 優先順位, コメント, 削除) VALUES (1, 5, '既存', 0)")
+        ' Numbers with a gap: the new comment takes the one after the highest.
+        Db.Execute("INSERT INTO レセコメントマスター (コメント番号, 優先順位, コメント, 削除) VALUES (2, 5, '既存', 0)")
         Dim numbers As New List(Of String), comments As New List(Of String), deleted As New List(Of String), back As Drawing.Color
         Dim seen = WithForm(Sub(f)
                                 Dim grid = f.dgvコメント編集
@@ -50,15 +51,15 @@ Public Class CommentMasterTests
                                 deleted = Column(grid, "コメント")
                                 Ui.ClickCell(grid, 0, 0)
                             End Sub, PickColour, Ui.Cancel, Ui.OK, Ui.OK, Ui.OK)
-        Assert.Equal({"2", "1"}, numbers)
+        Assert.Equal({"3", "2"}, numbers)
         Assert.Equal({"在宅", "既存"}, comments)
         Assert.Equal(Drawing.Color.FromArgb(255, 64, 128, 192).ToArgb(), back.ToArgb())
         Assert.Equal({"在宅"}, deleted)
         ' the colour dialog's form has no name
         Assert.Equal({"frmコメント編集", "", "[在宅]を削除してもよろしいですか?", "キャンセルしました", "[在宅]を削除してもよろしいですか?", "[在宅]を復活します!"}, seen)
-        Assert.Equal("ff4080c0", Db.Scalar("SELECT カラーコード FROM レセコメントマスター WHERE コメント番号 = 2"))
-        Assert.Equal(2, Db.Scalar("SELECT 優先順位 FROM レセコメントマスター WHERE コメント番号 = 2"))
-        Assert.Equal(False, Db.Scalar("SELECT 削除 FROM レセコメントマスター WHERE コメント番号 = 2"))
+        Assert.Equal("ff4080c0", Db.Scalar("SELECT カラーコード FROM レセコメントマスター WHERE コメント番号 = 3"))
+        Assert.Equal(2, Db.Scalar("SELECT 優先順位 FROM レセコメントマスター WHERE コメント番号 = 3"))
+        Assert.Equal(False, Db.Scalar("SELECT 削除 FROM レセコメントマスター WHERE コメント番号 = 3"))
     End Sub
 
     <Fact>
