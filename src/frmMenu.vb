@@ -87,9 +87,9 @@ Public Class frmMenu
 
     Private Sub dgvレセデータ_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvレセデータ.CellClick
 
-        ' True only for column 0, the 削除 button column; clicks on any other column do nothing
-        ' here.
-        If Not dgvレセデータ.CurrentCell.ColumnIndex <> 0 Then
+        ' True only for a cell of column 0, the 削除 button column; clicks on any other column, and
+        ' on the headers (row -1), do nothing here.
+        If e.RowIndex >= 0 AndAlso Not e.ColumnIndex <> 0 Then
             '削除ボタンがクリックされた時のみ確認表示する
             Dim DelDate, DelYaku, DelPay As String
 
