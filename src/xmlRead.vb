@@ -32,13 +32,12 @@ Public Module xmlRead
     ''' </summary>
     Public Sub XmlReader(ByVal strDirectory As String)
         Dim dblc As DBLocationClass
-        Dim fsrs As FileStream
 
         If File.Exists(strDirectory) Then
             Dim xrs1 As New XmlSerializer(GetType(DBLocationClass))
-            fsrs = New FileStream(strDirectory, FileMode.Open)
-            dblc = xrs1.Deserialize(fsrs)
-            fsrs.Close()
+            Using fsrs = New FileStream(strDirectory, FileMode.Open)
+                dblc = xrs1.Deserialize(fsrs)
+            End Using
             ' The server name for every connection string in this module comes from this single
             ' field.
             XMLDirectory = dblc.strDBLocation
@@ -272,8 +271,8 @@ Public Module xmlRead
             Dim dr1 As DataRow
             Dim intcnt As Integer
             dt1 = ds.Tables("患者")
-            ' The bar's value is the row index, so its range is 0 to Count - 1.
-            frmMenu.pgb全患者リストビュー.Maximum = dt1.Rows.Count - 1
+            ' The bar's value is the row index, so its range is 0 to Count - 1 (0 to 0 with no patients).
+            frmMenu.pgb全患者リストビュー.Maximum = Math.Max(dt1.Rows.Count - 1, 0)
             frmMenu.pgb全患者リストビュー.Visible = True
             For intcnt = 0 To dt1.Rows.Count - 1
                 frmMenu.pgb全患者リストビュー.Value = intcnt
@@ -406,6 +405,7 @@ Public Module xmlRead
             frmMenu.pgb全患者リストビュー.Visible = False
 
         Catch ex As Exception
+            frmMenu.pgb全患者リストビュー.Visible = False
             MessageBox.Show("データベースの設定が必要です" & vbCrLf _
                    & "データベース設定メニューを実行してください")
             Exit Sub
@@ -452,7 +452,7 @@ Public Module xmlRead
             ' the first row whose colour code is not null, and later colours are ignored.
             For lngCnt = 0 To dt.Rows.Count - 1
                 dr = dt.Rows(lngCnt)
-                If IsDBNull("略称") = False Then
+                If IsDBNull(dr("略称")) = False Then
                     strComment = strComment & dr("略称")
                 End If
                 If IsDBNull(dr("カラーコード")) = False And boolColor = False Then
@@ -515,7 +515,7 @@ Public Module xmlRead
             Dim lngCnt As Integer
             For lngCnt = 0 To dt.Rows.Count - 1
                 dr = dt.Rows(lngCnt)
-                If IsDBNull("略称") = False Then
+                If IsDBNull(dr("略称")) = False Then
                     strComment = strComment & dr("略称")
                 End If
                 If IsDBNull(dr("カラーコード")) = False And boolColor = False Then
