@@ -401,7 +401,7 @@ Public Class frm全患者リストビュー
                 objCon.Close()
                 Exit Sub
             Else
-                ' Only the first forecast row for this pharmacy and patient receives the summary.
+                ' レセ全患者来局予測データ is keyed by 薬局番号 and 患者番号, so Rows(0) is this patient's only forecast row.
                 r = datable.Rows(0)
                 r("コメント") = xmlRead.strComment
                 r("カラー") = xmlRead.strColor

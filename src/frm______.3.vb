@@ -369,7 +369,7 @@ Public Class frm来局予定一覧
             cn.Close()
             Return
         End If
-        ' Only the first prediction row for this patient gets the new comment and colour.
+        ' レセ来局予測データ is keyed by 薬局番号 and 患者番号, so Rows(0) is this patient's only forecast row.
         dr = dt.Rows(0)
         dr("コメント") = xmlRead.strComment
         dr("カラー") = xmlRead.strColor
