@@ -69,11 +69,11 @@ Public Class DBSetting
         'コネクション作成
         con = New SqlConnection
 
-        ' The Data Source comes from xmlRead.XMLDirectory, read back from the file just written.
+        ' The Data Source comes from xmlRead.DBLocation, read back from the file just written.
         Call xmlRead.XmlReader(txtXMLDirectory.Text)
 
         '最初はRDBに繋いで、失敗したらmasterに繋いで、RDBを作る
-        con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        con.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         ' Trying RDB first leaves an existing database untouched; any open failure, including an
         ' unreachable server, falls through to the CREATE DATABASE attempt.
@@ -82,7 +82,7 @@ Public Class DBSetting
         Catch ex As Exception
             '・RDBデータベースに繋げられなかった時:master繋ぎ
             Call xmlRead.XmlReader(txtXMLDirectory.Text)
-            con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=master;Integrated Security=true"
+            con.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=master;Integrated Security=true"
 
             'RDBデータベースの作成
             Dim cmd_new_create As New SqlCommand("CREATE DATABASE RDB", con)
@@ -114,7 +114,7 @@ Public Class DBSetting
         'マスターから、
         'RDBを使用出来るか？
         Call xmlRead.XmlReader(txtXMLDirectory.Text)
-        con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true;User ID=Administrator;Password=" & txtPassWord.Text
+        con.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true;User ID=Administrator;Password=" & txtPassWord.Text
 
         Try
             '全テーブルの確認を行う

@@ -36,7 +36,7 @@ Public Class frmImport
 
     End Sub
 
-    Private Sub btn読み込み_Click(sender As Object, e As EventArgs) Handles btnデータ取り込み開始.Click
+    Private Sub btnデータ取り込み開始_Click(sender As Object, e As EventArgs) Handles btnデータ取り込み開始.Click
 
         If (txtDirectory.Text = "") Then
             MsgBox("読み込むファイルを指定してください", vbOKOnly, "ファイル指定")
@@ -57,7 +57,7 @@ Public Class frmImport
             '基本情報データセットを複数取得する
             db = New SqlConnection()
             xmlRead.XmlReader("C:\DBSetting.xml")
-            db.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            db.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim da As SqlDataAdapter
             Dim myData As DataSet = New DataSet("Kihon")

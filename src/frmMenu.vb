@@ -53,7 +53,7 @@ Public Class frmMenu
             'Xmlの内容をXmlreader内で変数に代入
             xmlRead.XmlReader("C:\DBSetting.xml")
 
-            Connection_RDB.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            Connection_RDB.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             'テーブル定義のできるSELECT文
             Dim Adapter As New SqlClient.SqlDataAdapter("SELECT r.薬局番号, r.支払機関コード, r.調剤年月 as 調剤年月コード, RIGHT(r.調剤年月, 4) AS 調剤年月, (CASE r.支払機関コード WHEN '1' THEN '社会保険診療報酬支払基金' WHEN '2' THEN '国民健康保険団体連合会' END) AS 支払機関名 FROM レセ来局情報 as r GROUP BY r.薬局番号, r.調剤年月, r.支払機関コード ORDER BY r.調剤年月 DESC, r.支払機関コード", Connection_RDB)
@@ -110,7 +110,7 @@ Public Class frmMenu
                     'Xmlの内容をXmlreader内で変数に代入
                     xmlRead.XmlReader("C:\DBSetting.xml")
 
-                    con.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+                    con.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
                     ' These three keys are the same ones the list query groups by, so one grid row
                     ' deletes exactly the data it summarised.

@@ -23,7 +23,7 @@ Public Class frmコメント編集
             xmlRead.XmlReader("C:\DBSetting.xml")
 
             '読み込んだXMLファイルの内容をプロパティに格納し接続コマンドを作成
-            sqlconnet.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            sqlconnet.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim aryDs As New DataSet("レセコメント")
 
@@ -90,7 +90,7 @@ Public Class frmコメント編集
         Dim NewRow As DataRow
         Dim newComment_id As Integer = 1
         xmlRead.XmlReader("C:\DBSetting.xml")
-        sqlConnet.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        sqlConnet.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         Dim BigDs As New DataSet("レセコメント")
 
@@ -145,7 +145,7 @@ Public Class frmコメント編集
             Dim sqlConnet As New SqlConnection
             Dim sqlCmdBuilder As SqlCommandBuilder
             xmlRead.XmlReader("C:\DBSetting.xml")
-            sqlConnet.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            sqlConnet.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim BigDs As New DataSet("レセコメント")
 
@@ -191,7 +191,7 @@ Public Class frmコメント編集
             Dim sqlConnet As New SqlConnection
             Dim sqlCmdBuilder As SqlCommandBuilder
             xmlRead.XmlReader("C:\DBSetting.xml")
-            sqlConnet.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            sqlConnet.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim BigDs As New DataSet("レセコメント")
 

@@ -28,7 +28,7 @@ Public Class frmプレビュー
             xmlRead.XmlReader("C:\DBSetting.xml")
             ' The server name comes from the settings file; the connection signs in with the
             ' Windows account.
-            db.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            db.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             'アダプタを定義
             Dim ds As seltetra.ds印刷用 = New seltetra.ds印刷用

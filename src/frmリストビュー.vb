@@ -32,7 +32,7 @@ Public Class frmリストビュー
         Dim drDNP As DataRow
 
         Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         ' Always 29 rows, index 0 to 28. The Down-key handler in dgvカレンダー_KeyDown checks for row
         ' 28, so both must change together.
@@ -74,7 +74,7 @@ Public Class frmリストビュー
         Dim i As Integer
 
         Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         For i = 0 To 28
             datViewDay = DateAdd(DateInterval.Day, i, CDate(txtFirstDay.Text))
@@ -110,7 +110,7 @@ Public Class frmリストビュー
 
         Try
             Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから薬局番号、患者番号とDBLocationを取得する
-            cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
             da = New SqlClient.SqlDataAdapter("SELECT * FROM レセ非営業日 as r WHERE r.非営業日 = @day", cn) '非営業日の検索
             da.SelectCommand.Parameters.AddWithValue("@day", datDay)
             da.Fill(ds, "非")
@@ -179,7 +179,7 @@ Public Class frmリストビュー
         Dim i As Integer
         cn = New SqlClient.SqlConnection
         Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         Dim ds As New DataSet("来局患者予測")
         da = New SqlClient.SqlDataAdapter("SELECT r.薬局番号, r.来局予測日, r.患者番号, r.患者氏名, r.医療機関名, r.医師名, r.剤形コード, r.調剤日, r.調剤数量, r.コメント, r.カラー FROM レセ来局予測データ as r WHERE r.来局予測日 = @day", cn)
@@ -220,7 +220,7 @@ Public Class frmリストビュー
 
         cn = New SqlClient.SqlConnection
         Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         ds = New DataSet("コメントマスター")
         da = New SqlClient.SqlDataAdapter("SELECT * FROM レセコメントマスター as r WHERE r.削除 = 0 ORDER BY r.優先順位", cn)
         da.Fill(ds, "コメント")
@@ -295,7 +295,7 @@ Public Class frmリストビュー
 
             cn = New SqlClient.SqlConnection
             Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-            cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
             ds = New DataSet("患者コメント")
             da = New SqlClient.SqlDataAdapter("SELECT * FROM レセ患者コメント as r WHERE r.薬局番号 = @pharmacyNo AND r.患者番号 = @patientNo AND r.コメント番号 = @commentNo", cn)
             da.SelectCommand.Parameters.AddWithValue("@pharmacyNo", dgvPharmacyNo)
@@ -441,7 +441,7 @@ Public Class frmリストビュー
         'レセ患者登録テーブルから患者を抽出する。片方削除等の複雑な作業を考えこの環境でOp
         cn = New SqlClient.SqlConnection
         Call xmlRead.XmlReader("C:\DBSetting.xml") 'XMLファイルから情報を取得する
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         ds = New DataSet("登録患者リスト")
         da = New SqlClient.SqlDataAdapter("SELECT * FROM レセ患者登録 as r WHERE r.薬局番号 = @pharmacyNo AND r.患者番号 = @patientNo", cn)
         da.SelectCommand.Parameters.AddWithValue("@pharmacyNo", dgvPharmacyNo)

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Public Class frmリストプレビュー
-    Private Sub frmプレビュー_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmリストプレビュー_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         データ更新()
     End Sub
     Private Sub データ更新()
@@ -11,7 +11,7 @@ Public Class frmリストプレビュー
 
             'レポート用データセット
             xmlRead.XmlReader("C:\DBSetting.xml")
-            cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim sql As String
             Dim Ds As New ds印刷用

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Globalization
 Public Class frm全患者リストビュー
     Private intRow As Integer
-    Private Sub frmリストビュー_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm全患者リストビュー_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' The forecast table is rebuilt before the calendar reads its counts. This runs on every
         ' load, so the counts always reflect the latest data.
         Call xmlRead.全患者来局患者予測DB作成()
@@ -32,7 +32,7 @@ Public Class frm全患者リストビュー
         Dim datDay As Date
 
         xmlRead.XmlReader("C:\DBSetting.xml")
-        objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+        objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
             & ";Initial Catalog=RDB;Integrated Security=true"
 
         ' Fills 29 rows: the first day plus 28 following days. For example, a first day of the 1st
@@ -76,7 +76,7 @@ Public Class frm全患者リストビュー
         Dim dataSet = New DataSet("来局患者予測")
         Dim datDay As Date
         xmlRead.XmlReader("C:\DBSetting.xml")
-        objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+        objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
             & ";Initial Catalog=RDB;Integrated Security=true"
 
         ' The same 29-row pass as カレンダー初期設定, over rows that already exist.
@@ -123,7 +123,7 @@ Public Class frm全患者リストビュー
             Dim objCon As New SqlClient.SqlConnection
             Dim objBulder As SqlClient.SqlCommandBuilder
             xmlRead.XmlReader("C:\DBSetting.xml")
-            objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+            objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
                 & ";Initial Catalog=RDB;Integrated Security=true"
             Dim objDa As SqlClient.SqlDataAdapter
             Dim dataSet = New DataSet("表示色")
@@ -151,7 +151,7 @@ Public Class frm全患者リストビュー
 
     End Function
 
-    Private Sub frmリストビュー_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseWheel
+    Private Sub frm全患者リストビュー_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseWheel
         If e.Delta > 0 Then
             ' The scroll bar stops at its limits, but the first day still moves by one.
             txtFirstDay.Text = DateAdd(DateInterval.Day, -1, CDate(txtFirstDay.Text))
@@ -174,7 +174,7 @@ Public Class frm全患者リストビュー
         Me.Close()
     End Sub
 
-    Private Sub frmリストビュー_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frm全患者リストビュー_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         frmMenu.Show()
     End Sub
 
@@ -195,7 +195,7 @@ Public Class frm全患者リストビュー
         Dim objDa As SqlClient.SqlDataAdapter
         Dim dataSet = New DataSet("来局患者予測")
         xmlRead.XmlReader("C:\DBSetting.xml")
-        objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+        objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
             & ";Initial Catalog=RDB;Integrated Security=true"
 
         objDa = New SqlClient.SqlDataAdapter _
@@ -240,7 +240,7 @@ Public Class frm全患者リストビュー
 
         objCon = New SqlClient.SqlConnection
         xmlRead.XmlReader("C:\DBSetting.xml")
-        objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+        objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
             & ";Initial Catalog=RDB;Integrated Security=true"
 
         dataSet = New DataSet("コメントマスター")
@@ -314,7 +314,7 @@ Public Class frm全患者リストビュー
 
         objCon = New SqlClient.SqlConnection
         xmlRead.XmlReader("C:\DBSetting.xml")
-        objCon.ConnectionString = "Data Source=" & xmlRead.XMLDirectory _
+        objCon.ConnectionString = "Data Source=" & xmlRead.DBLocation _
             & ";Initial Catalog=RDB;Integrated Security=true"
 
         dataSet = New DataSet("患者コメント")

@@ -57,7 +57,7 @@ Public Class frm患者情報ポップアップ
 
         Call XmlRead.XmlReader("C:\DBSetting.xml")
 
-        con.ConnectionString = "Data Source=" & XMLDirectory & _
+        con.ConnectionString = "Data Source=" & DBLocation & _
              ";Initial Catalog=RDB;Integrated Security=true"
         ' データアダプターの設定
         SQL = "SELECT * FROM レセ来局情報 as r WHERE r.薬局番号 = @pharmacyNo AND r.患者番号 = @patientNo AND r.調剤日 < @dispenseDate ORDER BY r.調剤日 DESC"
@@ -119,7 +119,7 @@ Public Class frm患者情報ポップアップ
 
         Call XmlRead.XmlReader("C:\DBSetting.xml")
 
-        con.ConnectionString = "Data Source=" & XMLDirectory & _
+        con.ConnectionString = "Data Source=" & DBLocation & _
              ";Initial Catalog=RDB;Integrated Security=true"
         ' データアダプターの設定
         SQL = "SELECT * FROM レセ来局情報 as r WHERE r.薬局番号 = @pharmacyNo AND r.患者番号 = @patientNo AND r.調剤日 > @dispenseDate ORDER BY r.調剤日"

@@ -39,7 +39,7 @@ Public Class frm患者登録
         & "GROUP BY レセ患者登録.登録者"
 
         xmlRead.XmlReader("C:\DBSetting.xml")
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         da = New SqlDataAdapter(sqlstr, cn)
         da.Fill(ds, "患者検索")
@@ -57,7 +57,7 @@ Public Class frm患者登録
         Dim cb As SqlCommandBuilder
 
         xmlRead.XmlReader("C:\DBSetting.xml")
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         da = New SqlDataAdapter("SELECT k.薬局番号, k.患者番号, k.患者氏名, k.登録日, k.登録者 " _
         & "FROM レセ患者登録 as k",
@@ -100,7 +100,7 @@ Public Class frm患者登録
         & "or k.患者氏名 like '%' + @kensaku + '%'"
 
         xmlRead.XmlReader("C:\DBSetting.xml")
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         da = New SqlDataAdapter(sqlstr, cn)
         da.SelectCommand.Parameters.AddWithValue("@kensaku", txt検索.Text)
@@ -185,7 +185,7 @@ Public Class frm患者登録
 
         xmlRead.XmlReader("C:\DBSetting.xml")
 
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         ds = New DataSet("患者検索")
 
@@ -300,7 +300,7 @@ Public Class frm患者登録
 
         xmlRead.XmlReader("C:\DBSetting.xml")
 
-        cn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         ' DefaultButton2 makes Cancel the default, so pressing Enter does not delete.
         result = MsgBox(dgv登録患者.Item("患者氏名", dgv登録患者.CurrentCell.RowIndex).Value _

@@ -24,7 +24,7 @@ Public Class frm来局予定一覧
         xmlRead.XmlReader("C:\DBSetting.xml")
 
         cn.ConnectionString _
-            = "Data Source=" & xmlRead.XMLDirectory & ";" &
+            = "Data Source=" & xmlRead.DBLocation & ";" &
               "Initial Catalog=" & "RDB" & ";" & _
               "Integrated Security=true"
         'SQLコマンドのDA
@@ -104,7 +104,7 @@ Public Class frm来局予定一覧
         xmlRead.XmlReader("C:\DBSetting.xml")
 
         cn.ConnectionString _
-            = "Data Source=" & xmlRead.XMLDirectory & ";" &
+            = "Data Source=" & xmlRead.DBLocation & ";" &
               "Initial Catalog=" & "RDB" & ";" & _
               "Integrated Security=true"
 
@@ -167,7 +167,7 @@ Public Class frm来局予定一覧
 
         '接続設定
         cn.ConnectionString _
-            = "Data Source=" & xmlRead.XMLDirectory & ";" &
+            = "Data Source=" & xmlRead.DBLocation & ";" &
               "Initial Catalog=" & "RDB" & ";" & _
               "Integrated Security=true"
         da = New SqlDataAdapter("SELECT * FROM レセコメントマスター as r" _
@@ -207,7 +207,7 @@ Public Class frm来局予定一覧
         Me.ContextMenuStrip1.ShowImageMargin = False
     End Sub
 
-    Private Sub dgv患者リスト_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgv来局予定者一覧.CellContextMenuStripNeeded
+    Private Sub dgv来局予定者一覧_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgv来局予定者一覧.CellContextMenuStripNeeded
         Dim myDgv As DataGridView = CType(sender, DataGridView)
         If e.RowIndex >= 0 Then
             ' The row index is kept so that ItemClicked knows which patient was right-clicked. The
@@ -262,7 +262,7 @@ Public Class frm来局予定一覧
         xmlRead.XmlReader("C:\DBSetting.xml")
 
         cn.ConnectionString _
-            = "Data Source=" & xmlRead.XMLDirectory & ";" &
+            = "Data Source=" & xmlRead.DBLocation & ";" &
               "Initial Catalog=" & "RDB" & ";" & _
               "Integrated Security=true"
         da = New SqlDataAdapter("SELECT * FROM レセ患者コメント as r" _

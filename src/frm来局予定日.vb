@@ -41,7 +41,7 @@ Public Class frm来局予定日
 
 
         'データベース接続
-        sqlConnection1.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        sqlConnection1.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         'テーブル作成
         Dim myDataSet1 As New DataSet("来局患者予測")

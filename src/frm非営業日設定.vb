@@ -6,7 +6,7 @@ Public Class frm非営業日設定
         Dim cmb1 As SqlCommandBuilder
         Dim conn As New SqlClient.SqlConnection
         xmlRead.XmlReader("C:\DBSetting.xml")
-        conn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        conn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         '非営業日用データセット作成
         Dim da非営業日 As SqlDataAdapter
@@ -121,7 +121,7 @@ Public Class frm非営業日設定
         Try
             conn = New SqlClient.SqlConnection
             xmlRead.XmlReader("C:\DBSetting.xml")
-            conn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            conn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             '非営業日用データセット作成
             ds非営業日 = New DataSet("ds非営業日")
@@ -182,7 +182,7 @@ Public Class frm非営業日設定
             '曜日による非営業日設定
             conn = New SqlClient.SqlConnection
             xmlRead.XmlReader("C:\DBSetting.xml")
-            conn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            conn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             ds曜日 = New DataSet("ds非営業日")
 
@@ -240,7 +240,7 @@ Public Class frm非営業日設定
 
             Dim conn As New SqlClient.SqlConnection
             xmlRead.XmlReader("C:\DBSetting.xml")
-            conn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            conn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim dr As DataRow
             Dim ds As New DataSet("ds非営業日")
@@ -316,7 +316,7 @@ Public Class frm非営業日設定
 
         conn = New SqlClient.SqlConnection
         xmlRead.XmlReader("C:\DBSetting.xml")
-        conn.ConnectionString = "Data Source=" & xmlRead.XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        conn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         Dim msg As String
         ' DefaultButton2 makes Cancel the default, so pressing Enter does not delete.

@@ -5,7 +5,7 @@ Imports System.Globalization
 Public Module xmlRead
     Public str認証コード As String = "YOUR_AUTH_CODE"
 
-    Public XMLDirectory As String
+    Public DBLocation As String
     Public strID As String
     Public strKengen As String
     Public chkFlg As Boolean ' 印刷確認メッセージ設定
@@ -27,20 +27,20 @@ Public Module xmlRead
 
 
     ''' <summary>
-    ''' If the settings file is missing, only a message is shown. XMLDirectory keeps its previous
+    ''' If the settings file is missing, only a message is shown. DBLocation keeps its previous
     ''' value, and the caller goes on to build a connection string from it.
     ''' </summary>
-    Public Sub XmlReader(ByVal strDirectory As String)
+    Public Sub XmlReader(ByVal strPath As String)
         Dim dblc As DBLocationClass
 
-        If File.Exists(strDirectory) Then
+        If File.Exists(strPath) Then
             Dim xrs1 As New XmlSerializer(GetType(DBLocationClass))
-            Using fsrs = New FileStream(strDirectory, FileMode.Open)
+            Using fsrs = New FileStream(strPath, FileMode.Open)
                 dblc = xrs1.Deserialize(fsrs)
             End Using
             ' The server name for every connection string in this module comes from this single
             ' field.
-            XMLDirectory = dblc.strDBLocation
+            DBLocation = dblc.strDBLocation
         Else
             MsgBox("データベースの初期設定ファイル" & vbCrLf _
                    & "[C:\DBSetting.xml]がありません")
@@ -110,7 +110,7 @@ Public Module xmlRead
         XmlReader("C:\DBSetting.xml")
         ' This connects with Windows integrated authentication to the RDB catalog on the server
         ' read from the settings file.
-        cn.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        cn.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
         '登録抽出
         strSql = "SELECT * FROM レセ患者登録"
@@ -252,7 +252,7 @@ Public Module xmlRead
 
             'データベース設定読込
             XmlReader("C:\DBSetting.xml")
-            cn.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+            cn.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             '全登録抽出
             strSql = "DELETE FROM レセ全患者来局予測データ"
@@ -422,7 +422,7 @@ Public Module xmlRead
         Dim CnnStr As New SqlClient.SqlConnection                               'データベース接続オブジェクト
         'データベース設定読込
         XmlReader("C:\DBSetting.xml")
-        CnnStr.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        CnnStr.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         Dim strSql As String
         Dim da As SqlClient.SqlDataAdapter
         Dim dr As DataRow
@@ -473,7 +473,7 @@ Public Module xmlRead
         Dim CnnStr As New SqlClient.SqlConnection                               'データベース接続オブジェクト
         'データベース設定読込
         XmlReader("C:\DBSetting.xml")
-        CnnStr.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        CnnStr.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         Dim strSql As String
         Dim da As SqlClient.SqlDataAdapter
         Dim cm As SqlClient.SqlCommand
@@ -537,7 +537,7 @@ Public Module xmlRead
         Dim CnnStr As New SqlClient.SqlConnection                               'データベース接続オブジェクト
         'データベース設定読込
         XmlReader("C:\DBSetting.xml")
-        CnnStr.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        CnnStr.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         Dim strSql As String
         Dim da As SqlClient.SqlDataAdapter
         Dim dr As DataRow
@@ -568,7 +568,7 @@ Public Module xmlRead
         Dim CnnStr As New SqlClient.SqlConnection                               'データベース接続オブジェクト
         'データベース設定読込
         XmlReader("C:\DBSetting.xml")
-        CnnStr.ConnectionString = "Data Source=" & XMLDirectory & ";Initial Catalog=RDB;Integrated Security=true"
+        CnnStr.ConnectionString = "Data Source=" & DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
         Dim strSql As String
         Dim da As SqlClient.SqlDataAdapter
         Dim dr As DataRow
