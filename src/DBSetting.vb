@@ -46,7 +46,6 @@ Public Class DBSetting
                 Exit Sub
             End If
 
-            Dim str1 As String = txtXMLDirectory.Text
             Dim xml As New DBLocationClass
 
             xml.strDBLocation = txtDBLocation.Text

@@ -61,7 +61,6 @@ Public Class frmImport
 
             Dim da As SqlDataAdapter
             Dim myData As DataSet = New DataSet("Kihon")
-            Dim myRaiinData As DataSet = New DataSet("Raiin")
             Dim table As DataTable = myData.Tables("Kihon")
             Dim row As DataRow
 
@@ -218,7 +217,6 @@ Public Class frmImport
                                 row("処方番号") = raikyokuBangou
                                 row("剤形コード") = zaikeicode
                                 row("処方箋受付回") = CInt(chouzai(j, 3))
-                                row("剤形コード") = zaikeicode
                                 row("医師名") = chouzai(j, 0)
                                 ' The dates were stored by convertEra as yyyyMMdd and are split
                                 ' into yyyy/MM/dd for CDate. A date that convertEra could not
@@ -276,7 +274,6 @@ Public Class frmImport
                                 row("処方番号") = raikyokuBangou
                                 row("剤形コード") = zaikeicode
                                 row("処方箋受付回") = CInt(chouzai(j, 3))
-                                row("剤形コード") = zaikeicode
                                 row("医師名") = chouzai(j, 0)
                                 row("処方日") = CDate(chouzai(j, 1).Substring(0, 4) & "/" & chouzai(j, 1).Substring(4, 2) & "/" & chouzai(j, 1).Substring(6, 2))
                                 row("調剤日") = CDate(chouzai(j, 2).Substring(0, 4) & "/" & chouzai(j, 2).Substring(4, 2) & "/" & chouzai(j, 2).Substring(6, 2))

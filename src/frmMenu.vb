@@ -89,7 +89,7 @@ Public Class frmMenu
 
         ' True only for a cell of column 0, the 削除 button column; clicks on any other column, and
         ' on the headers (row -1), do nothing here.
-        If e.RowIndex >= 0 AndAlso Not e.ColumnIndex <> 0 Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = 0 Then
             '削除ボタンがクリックされた時のみ確認表示する
             Dim DelDate, DelYaku, DelPay As String
 

@@ -30,9 +30,6 @@ Public Class frmプレビュー
             ' Windows account.
             db.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
-            'アダプタを定義
-            Dim ds As seltetra.ds印刷用 = New seltetra.ds印刷用
-
             'SQL文生成
             Dim sqlWhere As String
             Dim 開始日 As Date

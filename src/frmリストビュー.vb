@@ -117,9 +117,8 @@ Public Class frmリストビュー
             sqlCB = New SqlClient.SqlCommandBuilder(da)
             dt = ds.Tables("非")
             If dt.Rows.Count = 0 Then
-                ' With Sunday as the first day, Weekday 7 is Saturday, which is shown blue. A date
-                ' in レセ非営業日 is red, whatever its weekday.
-                If Weekday(datDay, FirstDayOfWeek.Sunday) = 7 Then
+                ' Saturday is shown blue. A date in レセ非営業日 is red, whatever its weekday.
+                If Weekday(datDay, FirstDayOfWeek.Sunday) = vbSaturday Then
                     曜日色 = Drawing.Color.Blue
                 Else
                     曜日色 = Drawing.Color.Black
@@ -130,7 +129,6 @@ Public Class frmリストビュー
         Catch ex As Exception
 
         End Try
-        Exit Function
     End Function
 
     Private Sub frmリストビュー_MouseWheel(sender As Object, e As MouseEventArgs) Handles Me.MouseWheel
@@ -246,7 +244,6 @@ Public Class frmリストビュー
     End Sub
 
     Private Sub dgv患者リスト_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgv患者リスト.CellContextMenuStripNeeded
-        Dim dgv As DataGridView = CType(sender, DataGridView)
         If e.RowIndex >= 0 Then
             ' Remembers the right-clicked row. The menu click handler reads 患者番号 and 薬局番号 from
             ' intRow.
@@ -317,8 +314,7 @@ Public Class frmリストビュー
                 dr = dt.Rows(0)
                 Dim iCheck As String
                 iCheck = MessageBox.Show(e.ClickedItem.Text & "を削除します", "削除確認", MessageBoxButtons.OKCancel)
-                ' 1 is DialogResult.OK.
-                If iCheck = 1 Then
+                If iCheck = vbOK Then
                     strSQL = "DELETE FROM レセ患者コメント WHERE 薬局番号 = @pharmacyNo AND 患者番号 = @patientNo AND コメント番号 = @commentNo"
                     Dim cmm5 As New SqlClient.SqlCommand(strSQL, cn)
                     cmm5.Parameters.AddWithValue("@pharmacyNo", CInt(dgvPharmacyNo))
@@ -457,7 +453,7 @@ Public Class frmリストビュー
         Else
             dr = dt.Rows(0)
             strCheckPatient = MessageBox.Show(dgv患者リスト.Item("患者氏名", dgv患者リスト.CurrentCell.RowIndex).Value & " 様の登録を解除します", "登録解除の確認", MessageBoxButtons.OKCancel)
-            If strCheckPatient = 1 Then
+            If strCheckPatient = vbOK Then
                 ' The registration row is deleted first, then the forecast rows. Each delete opens
                 ' and closes the connection on its own, with no shared transaction.
                 strSQL = "DELETE FROM レセ患者登録 WHERE 薬局番号 = @pharmacyNo AND 患者番号 = @patientNo"

@@ -14,7 +14,6 @@ Public Class frmリストプレビュー
             cn.ConnectionString = "Data Source=" & xmlRead.DBLocation & ";Initial Catalog=RDB;Integrated Security=true"
 
             Dim sql As String
-            Dim Ds As New ds印刷用
             Dim dateValue As String
             ' Only "登録患者" reads the registered-patient table. Any other value reads the
             ' all-patients table.

@@ -40,7 +40,7 @@ Public Class frm全患者リストビュー
         For ix = 0 To 28
             Dim datable As DataTable
             Dim r As DataRow
-            datDay = DateAdd(DateInterval.Day, CDbl(ix), CDate(txtFirstDay.Text))
+            datDay = DateAdd(DateInterval.Day, ix, CDate(txtFirstDay.Text))
             objDa = New SqlClient.SqlDataAdapter _
                 ("SELECT COUNT(*) as 患者数 FROM レセ全患者来局予測データ as r WHERE r.来局予測日 = @day",
                 objCon)
@@ -83,7 +83,7 @@ Public Class frm全患者リストビュー
         For ix = 0 To 28
             Dim datable As DataTable
             Dim r As DataRow
-            datDay = DateAdd(DateInterval.Day, CDbl(ix), CDate(txtFirstDay.Text))
+            datDay = DateAdd(DateInterval.Day, ix, CDate(txtFirstDay.Text))
             objDa = New SqlClient.SqlDataAdapter _
                 ("SELECT COUNT(*) as 患者数 FROM レセ全患者来局予測データ as r WHERE r.来局予測日 = @day",
                 objCon)
@@ -135,8 +135,7 @@ Public Class frm全患者リストビュー
             objBulder = New SqlClient.SqlCommandBuilder(objDa)
             Dim datable As DataTable = dataSet.Tables("非")
             If datable.Rows.Count = 0 Then
-                ' Counting from Sunday as 1, the value 7 is Saturday.
-                If Weekday(datDay, FirstDayOfWeek.Sunday) = 7 Then
+                If Weekday(datDay, FirstDayOfWeek.Sunday) = vbSaturday Then
                     曜日色 = Color.Blue
                 Else
                     曜日色 = Color.Black
@@ -266,9 +265,6 @@ Public Class frm全患者リストビュー
     End Sub
 
     Private Sub dgv患者リスト_CellContextMenuStripNeeded(sender As Object, e As System.Windows.Forms.DataGridViewCellContextMenuStripNeededEventArgs) Handles dgv患者リスト.CellContextMenuStripNeeded
-        Dim dgv As DataGridView
-        dgv = CType(sender, DataGridView)
-
         If e.RowIndex >= 0 Then
             ' Remembers the right-clicked row, because ItemClicked uses intRow rather than the
             ' current cell.
@@ -344,8 +340,8 @@ Public Class frm全患者リストビュー
             ' データの更新
             Dim strMsgBox As String =
             MessageBox.Show(e.ClickedItem.Text & "を削除します", "削除確認", MessageBoxButtons.OKCancel)
-            ' OK is DialogResult 1. Cancel keeps the comment.
-            If strMsgBox = 1 Then
+            ' Cancel keeps the comment.
+            If strMsgBox = vbOK Then
                 Dim mySQL As String
                 mySQL = "DELETE FROM レセ患者コメント WHERE 薬局番号 = @company AND 患者番号 = @patient AND コメント番号 = @comment"
                 Dim myCom As SqlClient.SqlCommand = New SqlClient.SqlCommand(mySQL, objCon)

@@ -208,7 +208,6 @@ Public Class frm来局予定一覧
     End Sub
 
     Private Sub dgv来局予定者一覧_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgv来局予定者一覧.CellContextMenuStripNeeded
-        Dim myDgv As DataGridView = CType(sender, DataGridView)
         If e.RowIndex >= 0 Then
             ' The row index is kept so that ItemClicked knows which patient was right-clicked. The
             ' grid must not be reloaded between the click and the menu choice.

@@ -322,8 +322,7 @@ Public Class frm非営業日設定
         ' DefaultButton2 makes Cancel the default, so pressing Enter does not delete.
         msg = MsgBox(dgv非営業日.Item("非営業日", dgv非営業日.CurrentCell.RowIndex).Value & "を削除してもよろしいですか？", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel, "削除の確認")
 
-        ' 1 is the OK result of the OkCancel dialog.
-        If msg = 1 Then
+        If msg = vbOK Then
             Dim cmd As SqlCommand = New SqlCommand("DELETE FROM レセ非営業日 WHERE 薬局番号 = @PharmacyNo AND 非営業日 = @HolidayDate", conn)
             cmd.Parameters.AddWithValue("@PharmacyNo", 薬局)
             ' The cell value was read as a string, so it is converted back to a date for the

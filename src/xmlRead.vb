@@ -462,7 +462,6 @@ Public Module xmlRead
             Next
         End If
         CnnStr.Close()
-        Exit Sub
     End Sub
 
     ''' <summary>
@@ -525,7 +524,6 @@ Public Module xmlRead
             Next
         End If
         CnnStr.Close()
-        Exit Sub
 
     End Sub
 
