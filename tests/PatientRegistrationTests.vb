@@ -1,4 +1,4 @@
-' Job 5: 患者登録 from the menu, searching the imported patients, registering and deleting them.
+' 患者登録 from the menu, searching the imported patients, registering and deleting them.
 <Collection("db")>
 Public Class PatientRegistrationTests
 

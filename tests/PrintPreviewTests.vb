@@ -1,4 +1,4 @@
-' Job 7 and the lists' 印刷: the previews show the forecast rows that were asked for.
+' 印刷 from the schedule list and the two list views: the previews show the forecast rows asked for.
 <Collection("db")>
 Public Class PrintPreviewTests
 

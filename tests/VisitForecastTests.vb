@@ -1,4 +1,4 @@
-' Jobs 6, 8, 9 and 10: the visit forecast, its list, the calendar view and the two list views.
+' The visit forecast, its list, the calendar view and the two list views.
 <Collection("db")>
 Public Class VisitForecastTests
     Private Const Ph = "0123456"
